@@ -790,7 +790,6 @@ FileIO_DeletePanel_Err:
             ' Runs on first use and again after each rollover deletes the log, so every log file
             ' starts with the column header.
             Dim sw As StreamWriter = File.CreateText(strLogFilePathName)
-            Try
                 sw.WriteLine("")
                 sw.WriteLine("                            NORTHWIND AUDIO CONTROLS                            ")
                 sw.WriteLine("                                                                                ")
@@ -805,14 +804,10 @@ FileIO_DeletePanel_Err:
                 sw.WriteLine("  Date / Time Stamp       Function Name()               Reported Error String   ")
                 sw.WriteLine("----------------------    ------------------------------------------------------")
                 sw.Close()
-            Finally
-                If Not (sw Is Nothing) Then sw.Dispose()
-            End Try
         End If
 
         ' We want to append our output string to the errorlog.txt file
         Dim sr As StreamWriter = File.AppendText(strLogFilePathName)
-        Try
             'Write to the file
             Dim strFunct As String = sFunct & "()    "
             ' Pads "name()    " to 30 characters to line up with the header columns. Longer names
@@ -826,9 +821,6 @@ FileIO_DeletePanel_Err:
             sr.WriteLine(String.Format("{0:MM/dd/yyyy hh:mm:ss tt}", System.DateTime.Now) & "    " & strFunct & sErrString)
             'Close the file
             sr.Close()
-        Finally
-            If Not (sr Is Nothing) Then sr.Dispose()
-        End Try
 
         ' Does the file exist?
         If File.Exists(strLogFilePathName) Then
@@ -878,7 +870,6 @@ RecordError_Err:
 
         If Not File.Exists(strLogFilePathName) Then
             Dim sw As StreamWriter = File.CreateText(strLogFilePathName)
-            Try
                 sw.WriteLine("")
                 sw.WriteLine("                              NORTHWIND AUDIO CONTROLS                              ")
                 sw.WriteLine("                                                                                    ")
@@ -893,14 +884,10 @@ RecordError_Err:
                 sw.WriteLine("  Date / Time Stamp       Function Name()                   Reported Message String ")
                 sw.WriteLine("----------------------    ----------------------------------------------------------")
                 sw.Close()
-            Finally
-                If Not (sw Is Nothing) Then sw.Dispose()
-            End Try
         End If
 
         ' We want to append our output string to the activitylog.txt file
         Dim sr As StreamWriter = File.AppendText(strLogFilePathName)
-        Try
             'Write to the file
             Dim strFunct As String = sFunct & "()    "
             ' Pads to 34 characters to match this log's wider header column.
@@ -910,9 +897,6 @@ RecordError_Err:
             sr.WriteLine(String.Format("{0:MM/dd/yyyy hh:mm:ss tt}", System.DateTime.Now) & "    " & strFunct & sItemString)
             'Close the file
             sr.Close()
-        Finally
-            If Not (sr Is Nothing) Then sr.Dispose()
-        End Try
 
         ' Does the file exist?
         If File.Exists(strLogFilePathName) Then

@@ -107,7 +107,7 @@ Public Const gcMULTIPANLEX_LOGINTYPE As Integer = 140
 Public Const gcSERVER_LOGINREQ As Integer = 100
 
 ' escape char
-Public Const gcESC As Char = ControlChars.Esc
+Public Const gcESC As Char = ChrW(27)
 
 'panel xpoint associations
 Public Const gcPANEL_ASSOC_OUTPUT As Integer = 0          'outputs
@@ -522,4 +522,12 @@ Public Const gcDEMOMSGTYPE_STDGAIN As Integer = 200        ' standard gain demo 
 Public Const gcDEMOMSGTYPE_ADVGAIN As Integer = 250        ' advanced gain demo type
 Public Const gcDEMOMSGTYPE_OPTRELCFG As Integer = 300        ' opto/relay config demo type
 Public Const gcDEMOMSGTYPE_DEVIDSRCSEL As Integer = 500        ' device id source select demo type
+'
+' log message types, passed as the cDispMsgBox of RecordError and RecordSysLogItem (1 shows a MsgBox)
+'
+Public Enum eLogMessageType As Byte
+    scINFO = 0                                                   ' only logged
+    scERROR = 1                                                  ' logged after a MsgBox
+End Enum
+Public Const scERROR As Byte = eLogMessageType.scERROR
 End Module
