@@ -120,11 +120,11 @@ On Error GoTo ErrHndlr
             '
             If pnlinfo(iPanelIndex).bPresetExchange = True Then
                 ' In exchange mode the preset channel becomes the former active channel, and the
-                ' label shows the input name looked up for it. The lookup result must be below
-                ' iNumIns before it can index saInptAlphas.
+                ' label shows the output name looked up for it. The lookup result must be below
+                ' iNumOuts before it can index saOutptAlphas.
                 iButtonStates = iaOutptSortR(pnlinfo(iPanelIndex).iActiveChan)
-                If iButtonStates < sysinfo.iNumIns Then
-                    pnlinfo(iPanelIndex).lblPresetChan.Text = saInptAlphas(iButtonStates)
+                If iButtonStates < sysinfo.iNumOuts Then
+                    pnlinfo(iPanelIndex).lblPresetChan.Text = saOutptAlphas(iButtonStates)
                     pnlinfo(iPanelIndex).iPresetChan = pnlinfo(iPanelIndex).iActiveChan
                 End If
             End If
