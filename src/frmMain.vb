@@ -79,6 +79,10 @@ ExitProc:
 
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Dim i As Integer = 0
+
+        ' Write Out Any Changes to the Configuration File while the form is still whole: by its
+        ' Disposed event the default instance may already count as disposed.
+        If sysinfo.bOpen Then Call FileIO_WritePanelConfig()
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -171,12 +175,9 @@ ExitProc:
     Private Sub frmMain_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         On Error GoTo ErrorHandler
 
-        ' bOpen is set in the constructor. The panel config is written and the socket closed only
-        ' if the form got that far.
+        ' bOpen is set in the constructor. The socket is closed only if the form got that far; the
+        ' panel config was written as the form closed.
         If sysinfo.bOpen Then
-
-            ' Write Out Any Changes to the Configuration File
-            Call FileIO_WritePanelConfig()
 
             ' Disconnect from the server
             If sockClient.IsConnected Then
