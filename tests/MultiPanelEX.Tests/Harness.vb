@@ -99,6 +99,12 @@ Public Module Ui
     Public Sub Wait(ByVal seconds As Double)
         Pump(Function() False, seconds)
     End Sub
+
+    ''' <summary>Raises a control's mouse event as a left click at (x, y) inside it would.</summary>
+    Public Sub Mouse(ByVal c As Control, Optional ByVal evt As String = "OnMouseClick", Optional ByVal x As Integer = 5, Optional ByVal y As Integer = 5)
+        GetType(Control).GetMethod(evt, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Application.DoEvents()
+    End Sub
 End Module
 
 ''' <summary>
