@@ -185,12 +185,12 @@ Partial Public Class Setup
 					iMax = Gvars.bdata.Length
 					iSelectedButtonTemplate = Gvars.pnlinfo(index).iBtnTemplate
 					' With no templates the combo is only disabled. With one template it is fixed
-					' at item 0. Otherwise the stored template is used unless it exceeds the
-					' template count, in which case item 0 is selected.
+					' at item 1, that template. Otherwise the stored template is used unless it
+					' exceeds the template count, in which case item 0 is selected.
 					If (iMax <= 0) Then
 						cbBtnTemplate.Enabled = False
 					ElseIf (iMax = 1) Then
-						cbBtnTemplate.SelectedIndex = 0
+						cbBtnTemplate.SelectedIndex = 1
 						cbBtnTemplate.Enabled = False
 					Else
 						If (iSelectedButtonTemplate <= iMax) Then
@@ -258,7 +258,7 @@ Partial Public Class Setup
 					If (iMax <= 0) Then
 						cbBtnTemplate.Enabled = False
 					ElseIf (iMax = 1) Then
-						cbBtnTemplate.SelectedIndex = 0
+						cbBtnTemplate.SelectedIndex = 1
 						cbBtnTemplate.Enabled = False
 					Else
 						If (iSelectedButtonTemplate <= iMax) Then
@@ -320,7 +320,7 @@ Partial Public Class Setup
 					If (iMax <= 0) Then
 						cbBtnTemplate.Enabled = False
 					ElseIf (iMax = 1) Then
-						cbBtnTemplate.SelectedIndex = 0
+						cbBtnTemplate.SelectedIndex = 1
 						cbBtnTemplate.Enabled = False
 					Else
 						If (iSelectedButtonTemplate <= iMax) Then

@@ -196,9 +196,17 @@ ErrorHandler:
         End If
 
         ' The panels are rebuilt from the file, so pnlinfo and the list below reflect the
-        ' deletion.
+        ' deletion. The rebuilt panels then get the refreshes an edit save gives them.
         Panels_RemoveAll()
         FileIO_ReadPanelConfig()
+        Buttons_UpdateButtonData(16383)
+        Buttons_UpdateButtonTally(16383, 0, 16383)
+        Panels_UpdateOptoAssoc(16383)
+        Panels_UpdateActiveChannel(16383, 16383, 16383, 7)
+        Panels_UpdatePanelAlphas(10)
+        Panels_UpdatePanelAlphas(20)
+        Panels_UpdatePanelAlphas(30)
+        Panels_UpdatePanelAlphas(40)
 
         cbExistingPanels.Items.Clear()
 

@@ -444,7 +444,7 @@ OPS_Err_Handler:
 
     Dim iPnlIndex As Integer = cbExistingPanels.SelectedIndex
     ' Is this a new panel, if so initialize the Association Matrix
-    If iPnlIndex < pnlinfo.Length And iPnlIndex >= 0 Then
+    If iPnlIndex < pnlinfo.Length And iPnlIndex >= 0 And Not bCreatingNewPanel Then
       bPnlAssoc = True
     End If
 

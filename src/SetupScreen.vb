@@ -347,10 +347,10 @@ Partial Public Class Setup
             ' argument.
             pnlinfo(PnlNumToEdit).iActiveChan = 16383
             Panels_UpdateActiveChannel(16383, 16383, 16383, 7)
-            pnlinfo(PnlNumToEdit).UpdateLabels(10)
-            pnlinfo(PnlNumToEdit).UpdateLabels(20)
-            pnlinfo(PnlNumToEdit).UpdateLabels(30)
-            pnlinfo(PnlNumToEdit).UpdateLabels(40)
+            Panels_UpdatePanelAlphas(10)
+            Panels_UpdatePanelAlphas(20)
+            Panels_UpdatePanelAlphas(30)
+            Panels_UpdatePanelAlphas(40)
             ' Uses the output just saved, which for types 1 and 5 is the value the panel already
             ' had.
             Panels_UpdateGainValue(pnlinfo(PnlNumToEdit).iOutpt)
@@ -373,6 +373,7 @@ Partial Public Class Setup
             newpanel.iDisplaySignalPresent = cbSignalPresentOptions.SelectedIndex
             newpanel.bDisplayButtonSymbols = chkboxEnableButtonSymbols.Checked
             newpanel.bXpointGainReset = chkboxXptGainReset.Checked
+            newpanel.bTrackFader = chkBoxEnableFaderTracking.Checked
             newpanel.iActiveChan = 16383
             newpanel.iPresetChan = 16383
             ' These defaults stay in place for types 1 and 5, whose cases never assign channels.
