@@ -76,6 +76,8 @@ ErrHandler:
     '           iChan; iChan &H3FFF means every channel of that kind. A button is only redrawn
     '           when the update concerns it. Its image is base + 0 when on, base + 1 when off;
     '           base is the symbol pair of the button's kind if bDisplayButtonSymbols, else 0.
+    '           Opto/relay panels (type 50) show the states of their relay and active opto on
+    '           their test buttons.
     '****************************************************************************************
     '
     Public Sub Buttons_UpdateButtonTally(ByVal iPanelIndex As Integer, ByVal iTallyType As Integer, ByVal iChan As Integer)
@@ -105,6 +107,10 @@ ErrHandler:
         For I = iFirst To iLast
             If pnlinfo(I) Is Nothing Then Continue For
             With pnlinfo(I)
+                If .iPanelType = 50 Then
+                    .btnRelayTest.Image = IIf(.iOutpt < relaycfg.Length AndAlso relaycfg(.iOutpt).cState = 1, My.Resources.OptRelTestOnSmall, My.Resources.OptRelTestOffSmall)
+                    .btnOptoTest.Image = IIf(.iActiveChan < optocfg.Length AndAlso optocfg(.iActiveChan).cState = 1, My.Resources.OptRelTestOnSmall, My.Resources.OptRelTestOffSmall)
+                End If
                 If .iPanelType <> 100 And .iPanelType <> 110 And .iPanelType <> 120 Then Continue For
 
                 ' A count above 0 proves the template, its btn array and Buttons exist.

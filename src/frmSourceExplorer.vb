@@ -594,7 +594,7 @@ ErrorHandler:
                     End If
                 Next
                 With tvSourceSelect.Nodes.Add("  OFF  ")
-                    .Tag = sysinfo.iNumIns
+                    .Tag = sysinfo.iNumOptos
                     .ToolTipText = "Click left mouse button to select"
                     .ImageIndex = 4
                     .SelectedImageIndex = 4

@@ -58,6 +58,8 @@ Public Module Ui
     End Sub
 
     Private Sub Watch(ByVal sender As Object, ByVal e As EventArgs)
+        ' A dialog the program shows again (its default instance) is handed over again.
+        handled.RemoveAll(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If Not f.Visible OrElse handled.Contains(f) Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
