@@ -250,8 +250,8 @@ ErrHandler:
             For I = 0 To lPnlsOnScreen - 1
                 iChanIndex = pnlinfo(I).iOutpt
                 ' A channel index not below iNumOuts makes this a refresh of every panel from its
-                ' own output. The 8192 limit passes over panels whose output is &H3FFF.
-                If iChanIndex <= 8192 Then
+                ' own output. Panels on no real output (&H3FFF, or Off) are passed over.
+                If iChanIndex < sysinfo.iNumOuts Then
                     If Not pnlinfo(I).bDisplayGainFader Then Continue For
 
                     'Calculate the real world value from the count
