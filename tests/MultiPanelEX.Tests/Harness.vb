@@ -73,7 +73,8 @@ Public Module Ui
                 handled.Add(f)
                 Dim act As Action(Of Form) = pending(i).Value
                 pending.RemoveAt(i)
-                act(f)
+                ' Run outside this tick, so the watcher still answers what the action opens.
+                f.BeginInvoke(act, f)
             End If
         Next
     End Sub
