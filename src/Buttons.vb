@@ -22,17 +22,7 @@ Module Buttons
         Dim iFirst As Integer, iLast As Integer
         Dim iMaxButtons As Integer, iTemplate As Integer
 
-        If pnlinfo Is Nothing Then Exit Sub
-        iLast = pnlinfo.Length - 1
-        If iLast > 27 Then iLast = 27
-        If iPanelIndex = &H3FFF Then
-            iFirst = 0
-        ElseIf iPanelIndex >= 0 And iPanelIndex < pnlinfo.Length Then
-            iFirst = iPanelIndex
-            iLast = iPanelIndex
-        Else
-            Exit Sub
-        End If
+        If Not Buttons_PanelRange(iPanelIndex, iFirst, iLast) Then Exit Sub
 
         For I = iFirst To iLast
             If pnlinfo(I) Is Nothing Then Continue For
@@ -92,17 +82,7 @@ ErrHandler:
         Dim iBase As Integer        ' the on image of its symbol pair
         Dim bOn As Boolean
 
-        If pnlinfo Is Nothing Then Exit Sub
-        iLast = pnlinfo.Length - 1
-        If iLast > 27 Then iLast = 27
-        If iPanelIndex = &H3FFF Then
-            iFirst = 0
-        ElseIf iPanelIndex >= 0 And iPanelIndex < pnlinfo.Length Then
-            iFirst = iPanelIndex
-            iLast = iPanelIndex
-        Else
-            Exit Sub
-        End If
+        If Not Buttons_PanelRange(iPanelIndex, iFirst, iLast) Then Exit Sub
 
         For I = iFirst To iLast
             If pnlinfo(I) Is Nothing Then Continue For
@@ -386,4 +366,20 @@ ErrHandler:
         End If
         Buttons_CalcMaxButtons = 0
     End Function
+
+    ''' <summary>
+    ''' The panels a routine serves: every panel (at most 28) for 16383, else only iPanelIndex.
+    ''' False when there is no such panel.
+    ''' </summary>
+    Private Function Buttons_PanelRange(ByVal iPanelIndex As Integer, ByRef iFirst As Integer, ByRef iLast As Integer) As Boolean
+        If pnlinfo Is Nothing Then Return False
+        iFirst = 0
+        iLast = Math.Min(pnlinfo.Length - 1, 27)
+        If iPanelIndex = &H3FFF Then Return True
+        If iPanelIndex < 0 Or iPanelIndex >= pnlinfo.Length Then Return False
+        iFirst = iPanelIndex
+        iLast = iPanelIndex
+        Return True
+    End Function
+
 End Module
