@@ -106,15 +106,6 @@ Public Class ButtonPanelTests
                End Sub)
     End Sub
 
-    ' Presses the MOVE label, puts the screen pointer where lblMove_MouseMove reckons the panel's
-    ' top left lands at (x, y), and lets go.
-    Private Sub Drag(ByVal lbl As Control, ByVal x As Integer, ByVal y As Integer)
-        Mouse(lbl, "OnMouseDown")
-        Cursor.Position = New Drawing.Point(Main.Location.X + 508 + pnlinfo(CInt(lbl.Tag)).iCtlXposOffset + x, Main.Location.Y + 70 + y)
-        Mouse(lbl, "OnMouseMove")
-        Mouse(lbl, "OnMouseUp")
-    End Sub
-
     ' The button panel builders as the panel file asks: AutoTake hides Take, the fader follows
     ' DisplayGainFader, the controlled channel wins over the panel name, buttons stop at 16 (100,
     ' 120) and 32 (110), the button-only panel has no preset, Select or Take.

@@ -14,11 +14,7 @@ Public Class ExitChild
                    f.SetBounds(30, 40, 900, 640)
                    Wait(0.2)
                    f.AllowPanelMoveToolStripMenuItem.PerformClick()
-                   Dim move As Control = pnlinfo(1).pnlPanel.Controls("lblMove")
-                   Mouse(move, "OnMouseDown")
-                   Cursor.Position = New Drawing.Point(f.Location.X + 508 + pnlinfo(1).iCtlXposOffset + 200, f.Location.Y + 70 + 150)
-                   Mouse(move, "OnMouseMove")
-                   Mouse(move, "OnMouseUp")
+                   Drag(pnlinfo(1).pnlPanel.Controls("lblMove"), 200, 150)
                    f.ExitToolStripMenuItem.PerformClick()
                End Sub)
         Return 3

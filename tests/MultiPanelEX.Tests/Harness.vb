@@ -8,13 +8,17 @@ Imports System.Threading
 ''' <summary>
 ''' Runs every test body on one UI thread that lives for the whole run, as the program's own thread
 ''' would: its timers tick and socket events arrive only while a body pumps. A watcher timer on that
-''' thread answers the program's MsgBoxes and hands the dialogs it opens to the test.
+''' thread answers the program's MsgBoxes and hands the dialogs it opens to the test. The rest is
+''' what a user does at the program's windows: clicks, picks in the source explorer, drags.
 ''' </summary>
 Public Module Ui
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private uiThread As Thread
     Private ReadOnly handled As New List(Of Form)
-    Private ReadOnly pending As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    ' The dialogs the test waits for: which form it is, and what to run on it.
+    Private ReadOnly pending As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+    ' Mono shows a CommonDialog (ColorDialog, OpenFileDialog...) as a form of this type whose owner is the dialog.
+    Private ReadOnly dialogForm As Type = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
 
     ' Caption & "|" & text of each MsgBox the program showed, oldest first.
     Public ReadOnly Boxes As New List(Of String)
@@ -58,19 +62,17 @@ Public Module Ui
     End Sub
 
     Private Sub Watch(ByVal sender As Object, ByVal e As EventArgs)
-        ' A dialog the program shows again (its default instance) is handed over again.
-        handled.RemoveAll(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If Not f.Visible OrElse handled.Contains(f) Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
-                handled.Add(f)
+                Take(f)
                 Boxes.Add(f.Text & "|" & CStr(Field(f, "msgbox_text")))
                 f.DialogResult = If(CType(Field(f, "msgbox_buttons"), MessageBoxButtons) = MessageBoxButtons.OK, DialogResult.OK, BoxAnswer)
                 Continue For
             End If
-            Dim i As Integer = pending.FindIndex(Function(p) p.Key.IsInstanceOfType(f))
+            Dim i As Integer = pending.FindIndex(Function(p) p.Key(f))
             If i >= 0 Then
-                handled.Add(f)
+                Take(f)
                 Dim act As Action(Of Form) = pending(i).Value
                 pending.RemoveAt(i)
                 ' Run outside this tick, so the watcher still answers what the action opens.
@@ -79,13 +81,48 @@ Public Module Ui
         Next
     End Sub
 
-    Private Function Field(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    ' Leaves f to the watcher no more while it is shown. A dialog the program shows again (its
+    ' default instance) is handed over again, even when shown again before the next tick.
+    Private Sub Take(ByVal f As Form)
+        handled.Add(f)
+        Dim hidden As EventHandler = Nothing
+        hidden = Sub()
+                     If f.Visible Then Return
+                     handled.Remove(f)
+                     RemoveHandler f.VisibleChanged, hidden
+                 End Sub
+        AddHandler f.VisibleChanged, hidden
+    End Sub
+
+    ''' <summary>The value of o's non-public field name, declared on t (by default o's own type).</summary>
+    Public Function Field(ByVal o As Object, ByVal name As String, Optional ByVal t As Type = Nothing) As Object
+        Return If(t, o.GetType()).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    ' The CommonDialog that f shows on Mono, or Nothing when f is no such form.
+    Private Function DialogOf(ByVal f As Form) As CommonDialog
+        Return If(dialogForm.IsInstanceOfType(f), CType(Field(f, "owner", dialogForm), CommonDialog), Nothing)
     End Function
 
     ''' <summary>Runs act on the next dialog of type T that the program shows.</summary>
     Public Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
-        pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(CType(f, T))))
+        pending.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T, Sub(f) act(CType(f, T))))
+    End Sub
+
+    ''' <summary>Runs act on the next common dialog of type T (ColorDialog, OpenFileDialog...) that the program shows.</summary>
+    Public Sub WhenDialog(Of T As CommonDialog)(ByVal act As Action(Of T))
+        pending.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf DialogOf(f) Is T, Sub(f) act(CType(DialogOf(f), T))))
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next file dialog (Open, Save As) that the program shows as a user typing path
+    ''' into its name box and pressing Open or Save would.
+    ''' </summary>
+    Public Sub WhenFileDialog(ByVal path As String)
+        WhenDialog(Of FileDialog)(Sub(d)
+                                      CType(Field(d, "fileNameComboBox", GetType(FileDialog)), ComboBox).Text = path
+                                      CType(Field(d, "openSaveButton", GetType(FileDialog)), Button).PerformClick()
+                                  End Sub)
     End Sub
 
     ''' <summary>Pumps the UI thread until cond holds or the time is up; returns cond.</summary>
@@ -103,10 +140,50 @@ Public Module Ui
         Pump(Function() False, seconds)
     End Sub
 
+    ''' <summary>Raises a control's event through its protected On method evt ("OnScroll"...), as the control itself does.</summary>
+    Public Sub Raise(ByVal c As Control, ByVal evt As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(evt, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
     ''' <summary>Raises a control's mouse event as a left click at (x, y) inside it would.</summary>
     Public Sub Mouse(ByVal c As Control, Optional ByVal evt As String = "OnMouseClick", Optional ByVal x As Integer = 5, Optional ByVal y As Integer = 5)
-        GetType(Control).GetMethod(evt, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Raise(c, evt, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a panel's Select button (Preset, Output...) and then, in the source explorer it opens,
+    ''' raises evt (a click, or "OnNodeMouseDoubleClick") on the node named text; closes the explorer
+    ''' if the pick left it open. Returns what the explorer showed: "title|node,node...|open" (or closed).
+    ''' </summary>
+    Public Function Pick(ByVal btn As Control, ByVal text As String, Optional ByVal evt As String = "OnNodeMouseClick") As String
+        Dim seen As String = ""
+        WhenShown(Of frmSourceExplorer)(Sub(f)
+                                            Dim nodes As IEnumerable(Of TreeNode) = f.tvSourceSelect.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)()))
+                                            seen = f.Text & "|" & String.Join(",", nodes.Select(Function(n) n.Text.Trim()))
+                                            Raise(f.tvSourceSelect, evt, New TreeNodeMouseClickEventArgs(nodes.First(Function(n) n.Text.Trim() = text), MouseButtons.Left, 1, 0, 0))
+                                            seen &= "|" & If(f.Visible, "open", "closed")
+                                            If f.Visible Then f.Close()
+                                        End Sub)
+        Mouse(btn)
+        Return seen
+    End Function
+
+    ''' <summary>Moves a gain fader to value as a drag does: the value changes, then Scroll is raised.</summary>
+    Public Sub Drag(ByVal fader As TrackBar, ByVal value As Integer)
+        fader.Value = value
+        Raise(fader, "OnScroll", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Presses a panel's MOVE label, puts the screen pointer where lblMove_MouseMove reckons the
+    ''' panel's top left lands at (x, y), and lets go.
+    ''' </summary>
+    Public Sub Drag(ByVal lblMove As Control, ByVal x As Integer, ByVal y As Integer)
+        Mouse(lblMove, "OnMouseDown")
+        Cursor.Position = New Drawing.Point(Main.Location.X + 508 + pnlinfo(CInt(lblMove.Tag)).iCtlXposOffset + x, Main.Location.Y + 70 + y)
+        Mouse(lblMove, "OnMouseMove")
+        Mouse(lblMove, "OnMouseUp")
     End Sub
 End Module
 
@@ -178,14 +255,52 @@ Public Module Prog
     ''' <summary>
     ''' Starts a routing server stand-in on a free loopback port and connects the program to it, as
     ''' InitSocket would behind the licence check, then waits until the start-up reaches running.
+    ''' Each of changes, a "key values" line, takes the place of the lines with its key in the
+    ''' stand-in's system.txt (the changed copy is written to the current folder).
     ''' </summary>
-    Public Function Connect() As RoutingServer.RoutingServer
-        Dim srv As New RoutingServer.RoutingServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "system.txt"))
+    Public Function Connect(ParamArray changes() As String) As RoutingServer.RoutingServer
+        Dim sys As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "system.txt")
+        If changes.Length > 0 Then
+            Dim lines As List(Of String) = File.ReadAllLines(sys).ToList()
+            For Each l As String In changes
+                lines.RemoveAll(Function(x) x.StartsWith(l.Split(" "c)(0) & " "))
+                lines.Add(l)
+            Next
+            sys = Path.GetFullPath("system.txt")
+            File.WriteAllLines(sys, lines)
+        End If
+        Dim srv As New RoutingServer.RoutingServer(sys)
         srv.Start(0)
         Assert.True(sockClient.Connect("127.0.0.1", srv.Port, 5), sockClient.LastErrorString)
         Assert.True(Pump(Function() sysinfo.iStatus = 1 AndAlso Main.tsslStatusIndication.Text = "Connected", 30), "the start-up did not reach running")
         Return srv
     End Function
+
+    ''' <summary>
+    ''' Logs in through File > Setup Options with the password the server stand-in accepts and runs
+    ''' act on the Setup dialog the program then opens; closes the dialog unless act did, and returns
+    ''' once it closed. What act throws (a failed assertion) is thrown here.
+    ''' </summary>
+    Public Sub InSetup(ByVal act As Action(Of Setup))
+        Dim closed As Boolean = False
+        Dim err As Exception = Nothing
+        Ui.WhenShown(Of LoginForm1)(Sub(l)
+                                        l.tbPassword.Text = "setup123"
+                                        l.OK.PerformClick()
+                                    End Sub)
+        Ui.WhenShown(Of Setup)(Sub(s)
+                                   AddHandler s.FormClosed, Sub() closed = True
+                                   Try
+                                       act(s)
+                                   Catch ex As Exception
+                                       err = ex
+                                   End Try
+                                   If s.DialogResult = DialogResult.None Then s.Close()
+                               End Sub)
+        Main.SetupOptionsToolStripMenuItem.PerformClick()
+        Assert.True(Pump(Function() closed, 60), "Setup did not open and close")
+        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
 
     ''' <summary>PrgConfig.xml as the program writes it, with the given "Entry=Value" changes.</summary>
     Public Sub WritePrgConfig(ParamArray changes() As String)

@@ -1,47 +1,4 @@
-Imports System.Reflection
-
 Public Class LoginSettingsTests
-
-    ' Runs act on the next LoginForm1, from the dialog's own message loop.
-    Private Shared Sub OnLogin(ByVal act As Action(Of LoginForm1))
-        Ui.WhenShown(Of LoginForm1)(Sub(f) f.BeginInvoke(Sub() act(f)))
-    End Sub
-
-    ' Logs in through File > Setup Options with the server's password and runs act on the Setup
-    ' dialog the program then opens on its Program Settings tab; returns once that dialog closed.
-    Private Shared Sub InSetup(ByVal act As Action(Of Setup))
-        Dim closed As Boolean = False
-        Ui.WhenShown(Of Setup)(Sub(s)
-                                   AddHandler s.FormClosed, Sub() closed = True
-                                   s.BeginInvoke(Sub()
-                                                     s.TabControl1.SelectedTab = s.tpPrgSettings
-                                                     act(s)
-                                                 End Sub)
-                               End Sub)
-        OnLogin(Sub(f)
-                    f.tbPassword.Text = "setup123"
-                    f.OK.PerformClick()
-                End Sub)
-        Main.SetupOptionsToolStripMenuItem.PerformClick()
-        Assert.True(Pump(Function() closed, 30), "Setup did not open and close")
-    End Sub
-
-    ' Has click open an OpenFileDialog and answers it as a user typing path and pressing Open
-    ' would. On Mono the dialog is a Form (CommonDialog.DialogForm) whose owner holds the controls.
-    Private Shared Sub PickFile(ByVal path As String, ByVal click As Action)
-        Dim pick As Action(Of Form) = Nothing
-        pick = Sub(f)
-                   If f.GetType().DeclaringType IsNot GetType(CommonDialog) Then Ui.WhenShown(Of Form)(pick) : Return
-                   Dim fd As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                   Dim ctl = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fd)
-                   f.BeginInvoke(Sub()
-                                     CType(ctl("fileNameComboBox"), ComboBox).Text = path
-                                     CType(ctl("openSaveButton"), Button).PerformClick()
-                                 End Sub)
-               End Sub
-        Ui.WhenShown(Of Form)(pick)
-        click()
-    End Sub
 
     <Fact>
     Public Sub SetupLoginSendsThePasswordAndOpensSetupOnlyWhenTheServerAcceptsIt()
@@ -54,21 +11,19 @@ Public Class LoginSettingsTests
                    Dim setups As Integer = 0
                    Ui.WhenShown(Of Setup)(Sub(s)
                                               setups += 1
-                                              s.BeginInvoke(Sub() s.Cancel_Button.PerformClick())
+                                              s.Cancel_Button.PerformClick()
                                           End Sub)
                    ' An empty password is refused and the dialog stays open; a changed port is
                    ' stored and reconnected to before the password goes out.
                    Dim shown As String = "", stayed As Boolean = False
-                   OnLogin(Sub(f)
-                               shown = f.tbIPaddress.Text & ":" & f.tbIPport.Text
-                               f.OK.PerformClick()
-                               f.BeginInvoke(Sub()
-                                                 stayed = f.Visible
-                                                 f.tbIPport.Text = CStr(srv.Port)
-                                                 f.tbPassword.Text = "setup123"
-                                                 f.OK.PerformClick()
-                                             End Sub)
-                           End Sub)
+                   Ui.WhenShown(Of LoginForm1)(Sub(f)
+                                                   shown = f.tbIPaddress.Text & ":" & f.tbIPport.Text
+                                                   f.OK.PerformClick()
+                                                   stayed = f.Visible
+                                                   f.tbIPport.Text = CStr(srv.Port)
+                                                   f.tbPassword.Text = "setup123"
+                                                   f.OK.PerformClick()
+                                               End Sub)
                    Main.SetupOptionsToolStripMenuItem.PerformClick()
                    Assert.Equal("127.0.0.1:1250", shown)
                    Assert.Contains("MultiPanelEX|Invalid Password String Entered", Ui.Boxes)
@@ -83,10 +38,10 @@ Public Class LoginSettingsTests
                    Assert.True(Pump(Function() setups = 1, 30))
                    Assert.Contains("Login password was accepted by the server", Logged("ActivityLog.txt"))
                    ' Connected and unchanged: a wrong password is sent at once and rejected.
-                   OnLogin(Sub(f)
-                               f.tbPassword.Text = "setup12"
-                               f.OK.PerformClick()
-                           End Sub)
+                   Ui.WhenShown(Of LoginForm1)(Sub(f)
+                                                   f.tbPassword.Text = "setup12"
+                                                   f.OK.PerformClick()
+                                               End Sub)
                    Main.SetupOptionsToolStripMenuItem.PerformClick()
                    Assert.True(Pump(Function() Ui.Boxes.Contains("MultiPanelEX|Supplied Password Was Rejected By The Server")))
                    Wait(0.5)
@@ -107,6 +62,7 @@ Public Class LoginSettingsTests
                    Dim srv As RoutingServer.RoutingServer = Connect()
                    Dim shown As String = "", port As String = "", loaded As String = "", label As String = ""
                    InSetup(Sub(s)
+                               s.TabControl1.SelectedTab = s.tpPrgSettings
                                shown = String.Join("|", s.tbServerIP.Text, s.tbServerPort.Text, s.tbServerIP_BK.Text, s.tbServerPort_BK.Text,
                                                    s.txtTitle.Text, s.chkboxAllowManualServerSwap.Checked, s.chkboxAllowWorkbenchColorChange.Checked, s.chkboxChkCfgFileExtAtStartup.Checked,
                                                    s.btnSrvConnectCtl.Text, s.btnSrvConnectCtl_BK.Text, s.lblCurrentPnlCfgFile2.Text)
@@ -117,8 +73,10 @@ Public Class LoginSettingsTests
                                s.chkboxAllowWorkbenchColorChange.Checked = True
                                s.chkboxChkCfgFileExtAtStartup.Checked = True
                                s.txtTitle.Text = "Studio B"
-                               PickFile(Path.Combine(dir, "Wrong.saspcx"), Sub() s.btnLoadNewPnlCfg.PerformClick())
-                               PickFile(Path.Combine(dir, "Other.saspcx"), Sub() s.btnLoadNewPnlCfg.PerformClick())
+                               WhenFileDialog(Path.Combine(dir, "Wrong.saspcx"))
+                               s.btnLoadNewPnlCfg.PerformClick()
+                               WhenFileDialog(Path.Combine(dir, "Other.saspcx"))
+                               s.btnLoadNewPnlCfg.PerformClick()
                                loaded = s.lblCurrentPnlCfgFile2.Text
                                label = pnlinfo(0).lblCurrentCtlChan.Text.Trim()
                                s.OK_Button.PerformClick()
@@ -146,6 +104,7 @@ Public Class LoginSettingsTests
                    Assert.True(Pump(Function() sysinfo.iStatus = 1, 30))
                    Dim caption As String = ""
                    InSetup(Sub(s)
+                               s.TabControl1.SelectedTab = s.tpPrgSettings
                                caption = s.btnSrvConnectCtl.Text
                                s.btnSrvConnectCtl_BK.PerformClick()
                            End Sub)

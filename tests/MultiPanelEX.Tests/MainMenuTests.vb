@@ -102,12 +102,12 @@ Public Class MainMenuTests
                    Dim srv As RoutingServer.RoutingServer = Connect()
                    Assert.Equal(1, pnlinfo.Length)
 
-                   WhenDialog(Sub(d As OpenFileDialog) Answer(d, dir & "/other/Settings.saspcx"))
+                   WhenFileDialog(dir & "/other/Settings.saspcx")
                    Main.LoadProfileToolStripMenuItem.PerformClick()
                    Assert.Contains(Ui.Boxes, Function(b) b.StartsWith("Incorrect Filetype Detected|Selected File Is Not A Panel Configuration File"))
                    Assert.Equal(1, pnlinfo.Length)
 
-                   WhenDialog(Sub(d As OpenFileDialog) Answer(d, dir & "/other/Studio.saspcx"))
+                   WhenFileDialog(dir & "/other/Studio.saspcx")
                    Main.LoadProfileToolStripMenuItem.PerformClick()
                    Assert.Equal({"Studio A", "Studio B"}, pnlinfo.Select(Function(p) p.sPanelName).ToArray())
                    Assert.True(pnlinfo.All(Function(p) p.pnlPanel.Parent Is Main.pnlMainContainer))
@@ -160,31 +160,6 @@ Public Class MainMenuTests
                    Assert.Equal({New Drawing.Point(0, 0), New Drawing.Point(200, 150)}, pnlinfo.Select(Function(p) p.pnlPanel.Location).ToArray())
                End Sub)
     End Sub
-
-    ' Runs act on the next dialog of type T (ColorDialog, OpenFileDialog) that the program shows.
-    Private Shared Sub WhenDialog(Of T As CommonDialog)(ByVal act As Action(Of T))
-        Dim dialogForm As Type = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
-        Dim tmr As New Timer() With {.Interval = 40}
-        AddHandler tmr.Tick, Sub()
-                                 Dim d As T = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Select(Function(f) TryCast(Field(f, "owner", dialogForm), T)).FirstOrDefault(Function(o) o IsNot Nothing)
-                                 If d Is Nothing Then Exit Sub
-                                 tmr.Dispose()
-                                 act(d)
-                             End Sub
-        tmr.Start()
-    End Sub
-
-    ' Types a path into the file dialog's name box and presses Open.
-    Private Shared Sub Answer(ByVal d As FileDialog, ByVal file As String)
-        CType(Field(d, "fileNameComboBox", GetType(FileDialog)), ComboBox).Text = file
-        CType(Field(d, "openSaveButton", GetType(FileDialog)), Button).PerformClick()
-    End Sub
-
-    Private Shared Function Field(ByVal o As Object, ByVal name As String, Optional ByVal t As Type = Nothing) As Object
-        If t Is Nothing Then t = o.GetType()
-        If Not t.IsInstanceOfType(o) Then Return Nothing
-        Return t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
-    End Function
 
     ' Points Mono's file-backed registry (HKEY_CLASSES_ROOT lives in its machine store) at dir while
     ' body runs, so the program's registry writes stay in the test's folder.

@@ -1,44 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Opto/relay panels (J9), the gain fader (J10), device-ID tracking (J23), signal-present labels
 ''' (J24) and the label rules of PanelInformation, through the panels and controls the program builds.
 ''' </summary>
 Public Class OptoRelayGainTests
-
-    ' Clicks a Select button and then, in the source explorer it opens, the node named text, as a
-    ' left click does. The explorer is a default instance; it is let go so the next Select shows a
-    ' new one that Ui.WhenShown sees.
-    Private Shared Sub Pick(ByVal btn As Control, ByVal text As String)
-        Ui.WhenShown(Of frmSourceExplorer)(Sub(f)
-                                               Dim node As TreeNode = f.tvSourceSelect.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text.Trim() = text)
-                                               GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.tvSourceSelect, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
-                                               If f.Visible Then f.Close()
-                                           End Sub)
-        Mouse(btn)
-        MultiPanel_EX.My.MyProject.Forms.frmSourceExplorer = Nothing
-    End Sub
-
-    ' Moves a gain fader to value as a drag does: the value changes, then Scroll is raised.
-    Private Shared Sub Drag(ByVal tb As TrackBar, ByVal value As Integer)
-        tb.Value = value
-        GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tb, {EventArgs.Empty})
-    End Sub
-
-    ' As Connect, with a server stand-in whose system.txt has the given "key values" lines replaced.
-    Private Shared Function ConnectWith(ParamArray lines() As String) As RoutingServer.RoutingServer
-        Dim sys As List(Of String) = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "system.txt")).ToList()
-        For Each l As String In lines
-            sys.RemoveAll(Function(x) x.StartsWith(l.Split(" "c)(0) & " "))
-            sys.Add(l)
-        Next
-        File.WriteAllLines("system.txt", sys)
-        Dim srv As New RoutingServer.RoutingServer(Path.GetFullPath("system.txt"))
-        srv.Start(0)
-        Assert.True(sockClient.Connect("127.0.0.1", srv.Port, 5), sockClient.LastErrorString)
-        Assert.True(Pump(Function() sysinfo.iStatus = 1 AndAlso Main.tsslStatusIndication.Text = "Connected", 30), "the start-up did not reach running")
-        Return srv
-    End Function
 
     ' Another client selects input src on device dev, as a second panel on the server would (211).
     Private Shared Sub SelectOnDevice(ByVal port As Integer, ByVal dev As Integer, ByVal src As Integer)
@@ -102,7 +66,7 @@ Public Class OptoRelayGainTests
                    Dim p As PanelInformation = pnlinfo(0)
                    p.btnGainSetToZero.PerformClick()
                    Assert.Equal("MultiPanelEX|Complete Information Not Yet Received From System", Ui.Boxes.Last())
-                   Dim srv As RoutingServer.RoutingServer = ConnectWith("outlinks 1 1 0 0 0 0 0 0")
+                   Dim srv As RoutingServer.RoutingServer = Connect("outlinks 1 1 0 0 0 0 0 0")
 
                    Drag(p.tbGainFader, 1055)
                    Assert.True(Pump(Function() srv.GetGain(0) = 1055 AndAlso srv.GetGain(1) = 1055))

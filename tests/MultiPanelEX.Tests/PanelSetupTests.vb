@@ -1,43 +1,4 @@
-Imports System.Reflection
-
 Public Class PanelSetupTests
-
-    ' Runs act on the next visible form that matches, from a timer of its own: the harness
-    ' watcher answers a form instance once only, and the program shows one ConfirmDialog1 again
-    Private Shared Sub Answer(ByVal match As Func(Of Form, Boolean), ByVal act As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 40}
-        AddHandler tm.Tick, Sub()
-                                Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso match(x))
-                                If f Is Nothing Then Return
-                                tm.Stop()
-                                tm.Dispose()
-                                act(f)
-                            End Sub
-        tm.Start()
-    End Sub
-
-    ' Logs in through File > Setup Options and runs act on the Setup dialog the program opens,
-    ' posted to its message loop so the dialogs act opens are answered; then closes it
-    Private Shared Sub OpenSetup(ByVal act As Action(Of Setup))
-        Dim done As Boolean = False
-        Dim err As Exception = Nothing
-        Ui.WhenShown(Of LoginForm1)(Sub(l)
-                                        l.tbPassword.Text = "setup123"
-                                        l.OK.PerformClick()
-                                    End Sub)
-        Ui.WhenShown(Of Setup)(Sub(s) s.BeginInvoke(Sub()
-                                                         Try
-                                                             act(s)
-                                                         Catch ex As Exception
-                                                             err = ex
-                                                         End Try
-                                                         done = True
-                                                         s.Close()
-                                                     End Sub))
-        Main.SetupOptionsToolStripMenuItem.PerformClick()
-        Assert.True(Pump(Function() done, 60), "Setup did not open")
-        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
-    End Sub
 
     <Fact>
     Public Sub PanelSetupEditsCreatesDeletesAndSavesAsPanels()
@@ -48,74 +9,70 @@ Public Class PanelSetupTests
                    Start()
                    Dim srv As RoutingServer.RoutingServer = Connect()
                    Dim other As String = Path.Combine(Environment.CurrentDirectory, "Other.saspcx")
-                   OpenSetup(Sub(s)
-                                 ' select the button panel: its values, and the system's only template
-                                 s.cbExistingPanels.SelectedIndex = 1
-                                 Assert.Equal("Panel 1", s.tbPanelName.Text)
-                                 Assert.Equal(2, s.cbPanelType.SelectedIndex)
-                                 Assert.Equal(1, s.cbBtnTemplate.SelectedIndex)
-                                 ' edit: name, no gain fader (all panels rebuilt), Cue dropped on the associated buses
-                                 s.tbPanelName.Text = "Studio"
-                                 s.chkboxGainFaderVisible.Checked = False
-                                 s.TabControl2.SelectedTab = s.TabPage2
-                                 Ui.WhenShown(Of AssocBusChanSel)(Sub(a)
-                                                                      Dim it As ListViewItem = a.lvAvailChans.Items.Cast(Of ListViewItem)().First(Function(x) x.Text.StartsWith("Cue"))
-                                                                      it.Selected = True
-                                                                      Dim data As New DataObject("System.Windows.Forms.ListViewItem()", New ListViewItem() {it})
-                                                                      GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(a.lvSelectedChans, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)})
-                                                                      a.OK_Button.PerformClick()
-                                                                  End Sub)
-                                 s.btnAssocBusSel.PerformClick()
-                                 s.btnSaveChanges.PerformClick()
-                                 Assert.Equal({3, 6, 16383}, pnlinfo(1).AssocBusOutpts.Take(3).ToArray())
-                                 Assert.Equal(1, pnlinfo(1).iBtnTemplate)
-                                 Assert.Equal("Pgm L", pnlinfo(0).lblCurrentCtlChan.Text.Trim())
+                   InSetup(Sub(s)
+                               ' select the button panel: its values, and the system's only template
+                               s.cbExistingPanels.SelectedIndex = 1
+                               Assert.Equal("Panel 1", s.tbPanelName.Text)
+                               Assert.Equal(2, s.cbPanelType.SelectedIndex)
+                               Assert.Equal(1, s.cbBtnTemplate.SelectedIndex)
+                               ' edit: name, no gain fader (all panels rebuilt), Cue dropped on the associated buses
+                               s.tbPanelName.Text = "Studio"
+                               s.chkboxGainFaderVisible.Checked = False
+                               s.TabControl2.SelectedTab = s.TabPage2
+                               Ui.WhenShown(Of AssocBusChanSel)(Sub(a)
+                                                                    Dim it As ListViewItem = a.lvAvailChans.Items.Cast(Of ListViewItem)().First(Function(x) x.Text.StartsWith("Cue"))
+                                                                    it.Selected = True
+                                                                    Dim data As New DataObject("System.Windows.Forms.ListViewItem()", New ListViewItem() {it})
+                                                                    Raise(a.lvSelectedChans, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                                                                    a.OK_Button.PerformClick()
+                                                                End Sub)
+                               s.btnAssocBusSel.PerformClick()
+                               s.btnSaveChanges.PerformClick()
+                               Assert.Equal({3, 6, 16383}, pnlinfo(1).AssocBusOutpts.Take(3).ToArray())
+                               Assert.Equal(1, pnlinfo(1).iBtnTemplate)
+                               Assert.Equal("Pgm L", pnlinfo(0).lblCurrentCtlChan.Text.Trim())
 
-                                 ' a new panel: an empty name is refused; a cancelled bus choice leaves its buses unset
-                                 s.btnCreateNewPanel.PerformClick()
-                                 s.tbPanelName.Text = ""
-                                 s.btnSaveChanges.PerformClick()
-                                 Assert.Contains("Please Specify a Name For This Panel", Ui.Boxes.Last())
-                                 s.tbPanelName.Text = "Vert"
-                                 s.cbPanelType.SelectedIndex = 4
-                                 s.cbPanelOpMode.SelectedIndex = 2
-                                 s.cbCtlDevID.SelectedIndex = 5
-                                 s.chkBoxEnableFaderTracking.Checked = True
-                                 Ui.WhenShown(Of AssocBusChanSel)(Sub(a) a.Cancel_Button.PerformClick())
-                                 s.btnAssocBusSel.PerformClick()
-                                 s.btnSaveChanges.PerformClick()
-                                 Assert.Equal({"Panel 0", "Studio", "Vert"}, s.cbExistingPanels.Items.Cast(Of String)().ToArray())
-                                 Assert.Equal(120, pnlinfo(2).iPanelType)
-                                 Assert.Equal(5, pnlinfo(2).iDevID)
-                                 Assert.True(pnlinfo(2).bTrackFaderPosition)
-                                 Assert.All(pnlinfo(2).AssocBusOutpts, Sub(b) Assert.Equal(16383, b))
+                               ' a new panel: an empty name is refused; a cancelled bus choice leaves its buses unset
+                               s.btnCreateNewPanel.PerformClick()
+                               s.tbPanelName.Text = ""
+                               s.btnSaveChanges.PerformClick()
+                               Assert.Contains("Please Specify a Name For This Panel", Ui.Boxes.Last())
+                               s.tbPanelName.Text = "Vert"
+                               s.cbPanelType.SelectedIndex = 4
+                               s.cbPanelOpMode.SelectedIndex = 2
+                               s.cbCtlDevID.SelectedIndex = 5
+                               s.chkBoxEnableFaderTracking.Checked = True
+                               Ui.WhenShown(Of AssocBusChanSel)(Sub(a) a.Cancel_Button.PerformClick())
+                               s.btnAssocBusSel.PerformClick()
+                               s.btnSaveChanges.PerformClick()
+                               Assert.Equal({"Panel 0", "Studio", "Vert"}, s.cbExistingPanels.Items.Cast(Of String)().ToArray())
+                               Assert.Equal(120, pnlinfo(2).iPanelType)
+                               Assert.Equal(5, pnlinfo(2).iDevID)
+                               Assert.True(pnlinfo(2).bTrackFaderPosition)
+                               Assert.All(pnlinfo(2).AssocBusOutpts, Sub(b) Assert.Equal(16383, b))
 
-                                 ' Cancel Changes restores the stored name
-                                 s.tbPanelName.Text = "Oops"
-                                 s.btnCancelChanges.PerformClick()
-                                 Assert.Equal("Vert", s.tbPanelName.Text)
+                               ' Cancel Changes restores the stored name
+                               s.tbPanelName.Text = "Oops"
+                               s.btnCancelChanges.PerformClick()
+                               Assert.Equal("Vert", s.tbPanelName.Text)
 
-                                 ' delete Panel 0: Cancel keeps it, OK deletes it and the others show their channels
-                                 s.cbExistingPanels.SelectedIndex = 0
-                                 Answer(Function(f) TypeOf f Is ConfirmDialog1, Sub(f) CType(f, ConfirmDialog1).Cancel_Button.PerformClick())
-                                 s.btnDeletePanel.PerformClick()
-                                 Assert.Equal(3, pnlinfo.Length)
-                                 Answer(Function(f) TypeOf f Is ConfirmDialog1, Sub(f) CType(f, ConfirmDialog1).OK_Button.PerformClick())
-                                 s.btnDeletePanel.PerformClick()
-                                 Assert.Equal({"Studio", "Vert"}, pnlinfo.Select(Function(p) p.sPanelName).ToArray())
-                                 Assert.Equal("Pgm R", pnlinfo(0).lblCurrentCtlChan.Text.Trim())
-                                 Assert.Equal("CD 1", pnlinfo(0).Buttons(0).Text.Trim())
+                               ' delete Panel 0: Cancel keeps it, OK deletes it and the others show their channels
+                               s.cbExistingPanels.SelectedIndex = 0
+                               Ui.WhenShown(Of ConfirmDialog1)(Sub(f) f.Cancel_Button.PerformClick())
+                               s.btnDeletePanel.PerformClick()
+                               Assert.Equal(3, pnlinfo.Length)
+                               Ui.WhenShown(Of ConfirmDialog1)(Sub(f) f.OK_Button.PerformClick())
+                               s.btnDeletePanel.PerformClick()
+                               Assert.Equal({"Studio", "Vert"}, pnlinfo.Select(Function(p) p.sPanelName).ToArray())
+                               Assert.Equal("Pgm R", pnlinfo(0).lblCurrentCtlChan.Text.Trim())
+                               Assert.Equal("CD 1", pnlinfo(0).Buttons(0).Text.Trim())
 
-                                 ' Save As: the file name typed in the program's SaveFileDialog, then Save
-                                 Answer(Function(f) f.GetType().Name = "DialogForm", Sub(f)
-                                                                                         Dim dlg As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                                                                                         CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), ComboBox).Text = other
-                                                                                         CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
-                                                                                     End Sub)
-                                 s.tbPanelName.Text = "Studio B"
-                                 s.btnSaveAsChanges.PerformClick()
-                                 Assert.Equal(other, s.lblCurrentPnlCfgFile.Text)
-                             End Sub)
+                               ' Save As: the file name typed in the program's SaveFileDialog, then Save
+                               WhenFileDialog(other)
+                               s.tbPanelName.Text = "Studio B"
+                               s.btnSaveAsChanges.PerformClick()
+                               Assert.Equal(other, s.lblCurrentPnlCfgFile.Text)
+                           End Sub)
                    srv.Stop()
 
                    ' the next start reads the saved-as file: both panels there, active, as edited

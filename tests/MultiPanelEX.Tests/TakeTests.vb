@@ -1,26 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>Take on standard panels (J6), Preset Select (J7) and Output Select on XY panels (J8).</summary>
 Public Class TakeTests
 
     Private Shared Function Ctl(ByVal panel As Integer, ByVal name As String) As Control
         Return pnlinfo(panel).pnlPanel.Controls(name)
-    End Function
-
-    ' Clicks a Select button, then in the source explorer it opens raises evt (a click or a double
-    ' click) on the node named text. The explorer is let go so that Ui.WhenShown sees the next one.
-    Private Shared Function Pick(ByVal btn As Control, ByVal text As String, Optional ByVal evt As String = "OnNodeMouseClick") As String
-        Dim seen As String = ""
-        Ui.WhenShown(Of frmSourceExplorer)(Sub(f)
-                                               Dim nodes As IEnumerable(Of TreeNode) = f.tvSourceSelect.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)()))
-                                               seen = f.Text & "|" & String.Join(",", nodes.Select(Function(n) n.Text.Trim()))
-                                               GetType(TreeView).GetMethod(evt, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.tvSourceSelect, {New TreeNodeMouseClickEventArgs(nodes.First(Function(n) n.Text.Trim() = text), MouseButtons.Left, 1, 0, 0)})
-                                               seen &= "|" & If(f.Visible, "open", "closed")
-                                               If f.Visible Then f.Close()
-                                           End Sub)
-        Mouse(btn)
-        MultiPanel_EX.My.MyProject.Forms.frmSourceExplorer = Nothing
-        Return seen
     End Function
 
     <Fact>
@@ -106,8 +88,7 @@ Public Class TakeTests
                    Dim srv As RoutingServer.RoutingServer = Connect()
                    Dim p As PanelInformation = pnlinfo(0)
                    Assert.Equal("Aud L", p.lblCurrentCtlChan.Text.Trim())
-                   p.tbGainFader.Value = 900
-                   GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p.tbGainFader, {EventArgs.Empty})
+                   Drag(p.tbGainFader, 900)
                    Assert.True(Pump(Function() srv.GetGain(2) = 900 AndAlso p.lblGain.Text = "-12.4db"))
 
                    Assert.StartsWith("Output Selection - XY Type Panel|Outputs,Aud L,", Pick(Ctl(0, "btnOutptSel"), "Pgm R"))
