@@ -400,7 +400,6 @@ ErrHandler:
         ' Only a direction the template sets itself; otherwise it follows the new parent
         If tpl.Parent Is Nothing OrElse tpl.RightToLeft <> tpl.Parent.RightToLeft Then ctl.RightToLeft = tpl.RightToLeft
         ctl.Margin = tpl.Margin
-        ctl.Enabled = tpl.Enabled
         ctl.Text = tpl.Text
 
         If TypeOf tpl Is System.Windows.Forms.Label Then

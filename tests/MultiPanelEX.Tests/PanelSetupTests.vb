@@ -73,6 +73,8 @@ Public Class PanelSetupTests
                                s.btnSaveAsChanges.PerformClick()
                                Assert.Equal(other, s.lblCurrentPnlCfgFile.Text)
                            End Sub)
+                   ' panels rebuilt while Setup was shown take clicks once it has closed
+                   Assert.All({"btnBtnPreset", "btnBtnTake"}, Sub(n) Assert.True(pnlinfo(0).pnlPanel.Controls(n).Enabled, n))
                    srv.Stop()
 
                    ' the next start reads the saved-as file: both panels there, active, as edited
