@@ -160,6 +160,9 @@ ERROR_HANDLER:
         iCtr = 0
         On Error GoTo ERROR_HANDLER
 
+        ' Items dropped back onto the list they were dragged from stay where they are.
+        If (pnlItems(0).ListView Is sender) Then Exit Sub
+
         If (sender Is lvSelectedChans) Then
             ' A full selected list rejects the whole drop before any item moves.
             If (lvSelectedChans.Items.Count >= 16) Then
@@ -186,9 +189,9 @@ ERROR_HANDLER:
             sender.Items.Add(pnlItems(iCtr).Text)
 
             ' Each pass removes the first selected item of the other list. Removing it drops it
-            ' from SelectedItems, so the next pass removes the next one. This relies on the drag
-            ' coming from the other list and on that list's selection still matching the dragged
-            ' items.
+            ' from SelectedItems, so the next pass removes the next one. The drag comes from the
+            ' other list (checked above), and this relies on that list's selection still matching
+            ' the dragged items.
             If (sender Is lvAvailChans) Then
                 lvSelectedChans.Items.Remove(lvSelectedChans.SelectedItems(0))
             Else

@@ -51,8 +51,8 @@ Public Structure SystemInformation
    Dim iNumOptos As Integer    ' # of optos available on the current system
    Dim iNumRelays As Integer   ' # of relays available on the current system
    ''' <summary>
-   ''' UTIL_CheckVersionOk checks each part of this against a minimum. A part equal to 16383 makes
-   ''' that check fail.
+   ''' UTIL_CheckVersionOk checks the parts of this in order against a minimum. A part equal to
+   ''' 16383 makes that check fail.
    ''' </summary>
    Dim ver_mcu As VersionInfo   ' Holds the version info for the switcher (MCU)
    Dim ver_serv As VersionInfo  ' Holds the version info for the current iXP server
@@ -65,7 +65,7 @@ Public Structure VersionInfo
    Dim sVerString As String    ' Version Level in Text Format
    Dim iModuleType As Integer  ' Type of module (Standalone = 1; Server = 2; etc...
    ''' <summary>
-   ''' The four parts are compared separately, never as one combined number.
+   ''' The four parts are compared in order, as one version number.
    ''' </summary>
    Dim iVerNmbr_1 As Integer   ' The first version number in the version
    Dim iVerNmbr_2 As Integer   ' The second version number in the version

@@ -1385,7 +1385,7 @@ MsgRx_DecodeStLinks8888:
             '------------------------------------------------
             For iCnt = 0 To iBtnCount - 1
                 If iCnt >= 32 Then
-                    lCurrBytePntr = lCurrBytePntr + cBytesLabel + 6
+                    lCurrBytePntr = lCurrBytePntr + cBytesLabel + 8
                 Else
                     '---------------------------------------
                     'Grab button type
@@ -1667,7 +1667,7 @@ MsgRx_DecodeVerInfo8888:
             iBnds = bTempVar + 1
             bTempVar = InStr(iBnds, sBuff, ".")
         Loop
-        sTempString = Mid$(sBuff, iBnds, iDum - iBnds)
+        sTempString = Mid$(sBuff, iBnds, iDum - iBnds + 1)
         iaTemp(iInsertPtr) = Val(sTempString)
         'Get a local copy of the new version to save as the curret version
         If iType = 0 Then

@@ -940,7 +940,7 @@ ErrHandler:
         Dim iMaxIndex As Integer        'Maximmum index of the array
 
         'Don't do anything if the array is empty
-        If iaChanList.Length = 0 Then
+        If iaChanList.Length = 0 Or iCount < 1 Then
             Return &H3FFF
         End If
 

@@ -312,7 +312,7 @@ Partial Public Class Setup
 						chkboxDispChanControlled.Checked = False
 					End If
 					iSelectedButtonCount = Gvars.pnlinfo(index).iBtnCount
-					If iSelectedButtonCount > 32 Then iSelectedButtonCount = 32
+					If iSelectedButtonCount > 16 Then iSelectedButtonCount = 16
 					cbBtnCount.SelectedIndex = iSelectedButtonCount
 					cbBtnCount.Enabled = True
 					iMax = Gvars.bdata.Length
@@ -478,8 +478,7 @@ Partial Public Class Setup
 			Else
 				iMax = 16
 			End If
-			' Only type 110 gets the 32 list. For type 120 the count was clamped to 32 above, but
-			' here the list stops at 16, so a stored count of 17 to 32 is shown as 0.
+			' Only type 110 gets the 32 list. Types 100 and 120 were clamped to their 16 above.
 			If (iSelectedButtonCount > iMax) Then iSelectedButtonCount = 0
 			' The loop adds iMax + 1 entries ("0" to "16" or "0" to "32"), so a button count
 			' equals its list position. A count of 16 is item 16.

@@ -5,6 +5,7 @@ Partial Public Class Setup
         On Error GoTo ErrorHandler
 
         Dim bDoResetSocket As Boolean
+        Dim iPortCheck As Integer
         bDoResetSocket = False
 
         ' The reset check looks only at the server currently in use, the backup one when
@@ -31,6 +32,11 @@ Partial Public Class Setup
                 bDoResetSocket = True
             End If
         End If
+
+        ' Both ports are converted before any setting is stored, so a non-numeric one for either
+        ' server leaves every setting as it was.
+        If tbServerPort.Text <> "" Then iPortCheck = CInt(tbServerPort.Text)
+        If tbServerPort_BK.Text <> "" Then iPortCheck = CInt(tbServerPort_BK.Text)
 
         ' The new values are stored only after the comparison above, because that comparison
         ' needs the old ones.
@@ -262,7 +268,7 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        FileDlg.InitialDirectory = sysinfo.strPanelCfgFile
+        FileDlg.InitialDirectory = IO.Path.GetDirectoryName(IO.Path.GetFullPath(sysinfo.strPanelCfgFile))
         FileDlg.Filter = "saspcx (*.saspcx)|*.saspcx"
         FileDlg.FilterIndex = 1
         FileDlg.DefaultExt = "saspcx"

@@ -510,7 +510,8 @@ Error_handler:
                 Me.cbMinGain.Enabled = True
                 Me.cbMaxGain.Enabled = True
                 Me.chkboxDispChanControlled.Enabled = True
-                Me.chkboxEnableTakeSumOption.Enabled = True
+                ' Only the button panels (types 2 to 4) offer take-sum, as in cbPanelType_SelectedIndexChanged.
+                Me.chkboxEnableTakeSumOption.Enabled = (cbPanelType.SelectedIndex >= 2 And cbPanelType.SelectedIndex <= 4)
                 Me.cbSignalPresentOptions.Enabled = True
             End If
         Else

@@ -314,7 +314,7 @@ ErrorHandler:
     On Error GoTo ErrorHandler
 
     ' Set initial file dialog location and file type filter
-    fNewPnlCfgFile.InitialDirectory = sysinfo.strPanelCfgFile
+    fNewPnlCfgFile.InitialDirectory = IO.Path.GetDirectoryName(IO.Path.GetFullPath(sysinfo.strPanelCfgFile))
     fNewPnlCfgFile.Filter = "saspcx (*.saspcx)|*.saspcx"
 
     fNewPnlCfgFile.FilterIndex = 1
@@ -325,7 +325,7 @@ ErrorHandler:
       strNewPnlCfgFile = fNewPnlCfgFile.FileName
       fNewPnlCfgFile.Dispose()
       ' Choosing the file already loaded returns without reloading.
-      If strNewPnlCfgFile = sysinfo.strPanelCfgFile Then Exit Sub
+      If strNewPnlCfgFile = IO.Path.GetFullPath(sysinfo.strPanelCfgFile) Then Exit Sub
     Else
       fNewPnlCfgFile.Dispose()
       Exit Sub

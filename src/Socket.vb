@@ -136,6 +136,8 @@ procError:
         frmMain.ConnectPrimarySrvToolStripMenuItem.Text = "Connect To Primary SAS Server"
         frmMain.ConnectBackupSrvToolStripMenuItem.Tag = CByte(0)
         frmMain.ConnectBackupSrvToolStripMenuItem.Text = "Connect Backup SAS Server"
+        Setup.btnSrvConnectCtl.Text = "Connect"
+        Setup.btnSrvConnectCtl_BK.Text = "Connect"
         Call Panels_ClearLabelInfo()
         sysinfo.iStatus = 0 'no server connection
         sysinfo.iState = 0
@@ -210,13 +212,15 @@ procError:
     End Sub
     ''' <summary>
     ''' Up to 16383 queued bytes go out in one Write. Returns True when the queue is empty or every
-    ''' byte was written, and False on a socket error or a short write.
+    ''' byte was written, and False on a socket error or a short write. Bytes the socket did not
+    ''' take stay queued for the next call (OnWrite).
     ''' </summary>
     Function WriteTxBufToSocket() As Boolean
         On Error GoTo procError
         Dim btLocData(16383) As Byte
         Dim btTemp As Byte
         Dim iRetValue, iArrayPos, i As Integer
+        Dim lTxBufOutStart As Long = lTxBufOut
         iArrayPos = 0
         For i = 1 To 16383          'put serial data in a byte array
             iRetValue = MsgTx_TxReadByte()
@@ -235,6 +239,7 @@ procError:
 
         'write the TX data bytes to the TCP/IP socket
         iRetValue = sockClient.Write(btLocData, iArrayPos)
+        If iRetValue < iArrayPos Then lTxBufOut = (lTxBufOutStart + Math.Max(iRetValue, 0)) Mod 100000
         If iRetValue = -1 Then 'a socket error occured
             MsgBox(sockClient.LastErrorString, MsgBoxStyle.Exclamation)
             WriteTxBufToSocket = False

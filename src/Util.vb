@@ -89,11 +89,11 @@ On Error GoTo ErrHndlr
                                         xpoint.iInpt = bdata(iBtnTemplate).btn(k).iItem2
                                         If xpoint.iInpt < sysinfo.iNumIns Then
                                             MsgTx_LoadXpointCmnd(xpoint)
-                                            ' Restores the panel input so later buttons in the
-                                            ' loop route the right source. It is only needed on
-                                            ' this path because iInpt is changed nowhere else.
-                                            xpoint.iInpt = pnlinfo(iPanelIndex).iInpt
                                         End If
+                                        ' Restores the panel input so later buttons in the
+                                        ' loop route the right source. It is only needed on
+                                        ' this path because iInpt is changed nowhere else.
+                                        xpoint.iInpt = pnlinfo(iPanelIndex).iInpt
                                     End If
                                 End If
                             End If
@@ -271,24 +271,28 @@ ErrHndlr:
                                        ByVal iD1 As Integer, ByVal iD2 As Integer, _
                                        ByVal iD3 As Integer, ByVal iD4 As Integer) As Integer
 
-      ' Each of the first iCount parts must on its own be at least its minimum. The parts are not
-      ' compared as one version number, so MCU 2.0 against a 1.5 minimum returns 0. A checked part
-      ' equal to 16383 also fails. iCount of 0 or less returns 1, and values above 4 act as 4.
+      ' The first iCount parts are compared in order as one version number: the first part that
+      ' differs from its minimum decides, so MCU 2.0 against a 1.5 minimum returns 1. A checked
+      ' part equal to 16383 fails. iCount of 0 or less returns 1, and values above 4 act as 4.
       If iCount > 0 Then
          If sysinfo.ver_mcu.iVerNmbr_1 < iD1 Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_1 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_1 > iD1 Then Return 1
       End If
       If iCount > 1 Then
          If sysinfo.ver_mcu.iVerNmbr_2 < iD2 Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_2 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_2 > iD2 Then Return 1
       End If
       If iCount > 2 Then
          If sysinfo.ver_mcu.iVerNmbr_3 < iD3 Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_3 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_3 > iD3 Then Return 1
       End If
       If iCount > 3 Then
          If sysinfo.ver_mcu.iVerNmbr_4 < iD4 Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_4 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_4 > iD4 Then Return 1
       End If
 
       '

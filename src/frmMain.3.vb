@@ -640,7 +640,7 @@ ErrHandler:
 
         On Error GoTo ErrHandler
 
-        ofdTemp.InitialDirectory = sysinfo.strPanelCfgFile
+        ofdTemp.InitialDirectory = IO.Path.GetDirectoryName(IO.Path.GetFullPath(sysinfo.strPanelCfgFile))
         ofdTemp.Filter = "saspcx (*.saspcx)|*.saspcx"
         ofdTemp.FilterIndex = 1
         ofdTemp.RestoreDirectory = True
@@ -651,7 +651,7 @@ ErrHandler:
             ofdTemp.Dispose()
 
             'Prevent possible attempted reselection of the open file
-            If strPathFile = sysinfo.strPanelCfgFile Then Exit Sub
+            If strPathFile = IO.Path.GetFullPath(sysinfo.strPanelCfgFile) Then Exit Sub
 
         Else
             ofdTemp.Dispose()

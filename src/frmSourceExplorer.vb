@@ -8,6 +8,9 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class frmSourceExplorer
 
+    ' The panel this window was opened for; Deactivate stops servicing it and Activated resumes.
+    Private iOpenedPanelIndex As Integer
+
     ''' <summary>
     ''' Checks the panel index and the panel's channel fields before anything indexes the alpha
     ''' tables. Each failed check logs and closes the form instead of building the tree.
@@ -21,6 +24,7 @@ Public Class frmSourceExplorer
         Dim lPanelCount As Integer
         Dim sMessage As String
 
+        iOpenedPanelIndex = iServicingPanelIndex
         lButtonInput = pnlinfo(iServicingPanelIndex).iInpt
         lButtonOutput = pnlinfo(iServicingPanelIndex).iOutpt
         lButtonDeviceID = pnlinfo(iServicingPanelIndex).iDevID
@@ -173,6 +177,10 @@ ErrorHandler:
     ''' </summary>
     Private Sub frmSourceExplorer_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
         iServicingPanelIndex = 16383
+    End Sub
+
+    Private Sub frmSourceExplorer_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        iServicingPanelIndex = iOpenedPanelIndex
     End Sub
 
     Private Sub tvSourceSelect_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tvSourceSelect.KeyPress

@@ -41,6 +41,25 @@ Public Class ButtonPanelTests
                End Sub)
     End Sub
 
+    ' An 810 button whose listen input is past the inputs sends no listen, and the take goes on with
+    ' the panel's own input: the lit 800 output gives it up and the preset output gets it.
+    <Fact>
+    Public Sub InterlockedTakeKeepsThePanelInputPastAnInvalidListenInput()
+        Ui.Run(Sub()
+                   Scratch()
+                   WritePrgConfig()
+                   WritePanelFile("MultiPanel.saspcx", "PanelType=120;ControlMode=1;Input=3;Output=7;AutoTake=True")
+                   Start()
+                   Dim srv As RoutingServer.RoutingServer = Connect("button 810 5 99 Listen" & vbLf & "button 800 4 16383 Rec 1")
+                   Dim b() As Button = pnlinfo(0).Buttons
+                   Mouse(b(1))
+                   Assert.True(Pump(Function() srv.GetSources(4).SequenceEqual({3})))
+                   Mouse(b(0))
+                   Assert.True(Pump(Function() srv.GetSources(5).SequenceEqual({3}) AndAlso srv.GetSources(4).Length = 0), "the take lost the panel input")
+                   srv.Stop()
+               End Sub)
+    End Sub
+
     ' J12: with Sum chosen a source press adds the source to the output and a second press takes
     ' it off; without AllowSumming a saved Sum choice still replaces. The choice is saved and read
     ' back at the next start.

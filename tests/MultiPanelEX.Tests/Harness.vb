@@ -155,12 +155,17 @@ Public Module Ui
     ''' Clicks a panel's Select button (Preset, Output...) and then, in the source explorer it opens,
     ''' raises evt (a click, or "OnNodeMouseDoubleClick") on the node named text; closes the explorer
     ''' if the pick left it open. Returns what the explorer showed: "title|node,node...|open" (or closed).
+    ''' With away, another window is active in between, as when the user switches there and back.
     ''' </summary>
-    Public Function Pick(ByVal btn As Control, ByVal text As String, Optional ByVal evt As String = "OnNodeMouseClick") As String
+    Public Function Pick(ByVal btn As Control, ByVal text As String, Optional ByVal evt As String = "OnNodeMouseClick", Optional ByVal away As Boolean = False) As String
         Dim seen As String = ""
         WhenShown(Of frmSourceExplorer)(Sub(f)
                                             Dim nodes As IEnumerable(Of TreeNode) = f.tvSourceSelect.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)()))
                                             seen = f.Text & "|" & String.Join(",", nodes.Select(Function(n) n.Text.Trim()))
+                                            If away Then
+                                                Raise(f, "OnDeactivate", EventArgs.Empty)
+                                                Raise(f, "OnActivated", EventArgs.Empty)
+                                            End If
                                             Raise(f.tvSourceSelect, evt, New TreeNodeMouseClickEventArgs(nodes.First(Function(n) n.Text.Trim() = text), MouseButtons.Left, 1, 0, 0))
                                             seen &= "|" & If(f.Visible, "open", "closed")
                                             If f.Visible Then f.Close()

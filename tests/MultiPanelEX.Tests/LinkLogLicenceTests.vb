@@ -112,6 +112,12 @@ Public Class LinkLogLicenceTests
                        Assert.True(Pump(Function() Main.tsslStatusIndication.Text = "Disconnected"))
                        Assert.Contains("IP Connection Close Request Was Serviced", Logged("ActivityLog.txt"))
 
+                       ' A write the socket refuses leaves the bytes queued for the next one
+                       Do While MsgTx_TxReadByte() <> &H3FFF : Loop
+                       MsgTx_TxStoreByte(245)
+                       Assert.False(WriteTxBufToSocket())
+                       Assert.Equal(245, MsgTx_TxReadByte())
+
                        ' Disconnected, it reconnects through InitSocket, which meets the licence check.
                        Ui.Boxes.Clear()
                        primary.PerformClick()
@@ -174,6 +180,12 @@ Public Class LinkLogLicenceTests
                            write("third")
                            Assert.Equal(14, File.ReadAllLines(log).Length)
                        Next
+
+                       ' A log folder that is missing: the failure is shown once, and the call returns
+                       sysinfo.sLocalPath = Path.Combine(dir, "missing")
+                       Ui.Boxes.Clear()
+                       RecordError("LogTest", "lost", 0)
+                       Assert.StartsWith("Error Detected|RecordError / Error #", Ui.Boxes.Single())
                    Finally
                        sysinfo.sLocalPath = was
                    End Try

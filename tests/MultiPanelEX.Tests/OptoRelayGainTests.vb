@@ -25,6 +25,8 @@ Public Class OptoRelayGainTests
                    Assert.Equal("MultiPanelEX|Complete Information Not Yet Received From System", Ui.Boxes.Last())
                    Dim srv As RoutingServer.RoutingServer = Connect()
                    Assert.Equal({"Relay 1", "Opto 1", "None"}, {p.lblCurrentCtlChan, p.lblPresetChan, p.lblActiveChan}.Select(Function(l) l.Text.Trim()))
+                   ' A group list with no valid relay leaves a slot but counts none: no relay, not relay 1
+                   Assert.Equal(&H3FFF, Panels_FindLowestChan(New Integer() {0}, 0, 40))
 
                    Pick(p.pnlPanel.Controls("btnOutptSel"), "Relay 3")
                    Pick(p.pnlPanel.Controls("btnXYPreset"), "Opto 2")

@@ -19,15 +19,21 @@ Public Class PanelSetupTests
                                s.tbPanelName.Text = "Studio"
                                s.chkboxGainFaderVisible.Checked = False
                                s.TabControl2.SelectedTab = s.TabPage2
+                               Dim counts As String = ""
                                Ui.WhenShown(Of AssocBusChanSel)(Sub(a)
                                                                     Dim it As ListViewItem = a.lvAvailChans.Items.Cast(Of ListViewItem)().First(Function(x) x.Text.StartsWith("Cue"))
                                                                     it.Selected = True
                                                                     Dim data As New DataObject("System.Windows.Forms.ListViewItem()", New ListViewItem() {it})
+                                                                    ' dropped back onto its own list first: nothing moves
+                                                                    counts = a.lvAvailChans.Items.Count & "/" & a.lvSelectedChans.Items.Count
+                                                                    Raise(a.lvAvailChans, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                                                                    counts &= " " & a.lvAvailChans.Items.Count & "/" & a.lvSelectedChans.Items.Count
                                                                     Raise(a.lvSelectedChans, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
                                                                     a.OK_Button.PerformClick()
                                                                 End Sub)
                                s.btnAssocBusSel.PerformClick()
                                s.btnSaveChanges.PerformClick()
+                               Assert.Equal("7/1 7/1", counts)
                                Assert.Equal({3, 6, 16383}, pnlinfo(1).AssocBusOutpts.Take(3).ToArray())
                                Assert.Equal(1, pnlinfo(1).iBtnTemplate)
                                Assert.Equal("Pgm L", pnlinfo(0).lblCurrentCtlChan.Text.Trim())
@@ -86,6 +92,28 @@ Public Class PanelSetupTests
                    Assert.Equal(1, pnlinfo(0).iBtnTemplate)
                    Assert.False(pnlinfo(0).bDisplayGainFader)
                    Assert.True(pnlinfo(1).bTrackFaderPosition)
+               End Sub)
+    End Sub
+
+    ' Each button panel's stored count is shown up to its type's limit: 32 for 110, 16 for 120.
+    <Fact>
+    Public Sub PanelSetupShowsEachButtonPanelsCountUpToItsTypesLimit()
+        Ui.Run(Sub()
+                   Scratch()
+                   WritePrgConfig()
+                   WritePanelFile("MultiPanel.saspcx", "PanelType=100;UserBtnCount=8", "PanelType=110;UserBtnCount=24", "PanelType=120;UserBtnCount=20")
+                   Start()
+                   Dim srv As RoutingServer.RoutingServer = Connect()
+                   Dim shown As New List(Of Integer)
+                   InSetup(Sub(s)
+                               For Each i As Integer In {1, 0, 2}
+                                   s.cbExistingPanels.SelectedIndex = i
+                                   shown.Add(s.cbBtnCount.SelectedIndex)
+                               Next
+                           End Sub)
+                   Assert.Equal({24, 8, 16}, shown)
+                   Assert.DoesNotContain(Ui.Boxes, Function(b) b.StartsWith("Error Detected"))
+                   srv.Stop()
                End Sub)
     End Sub
 End Class

@@ -69,6 +69,9 @@ Public Class TakeTests
                    Assert.Equal("CD 2", pnlinfo(0).lblPresetChan.Text.Trim())
                    Assert.Equal(3, pnlinfo(0).iPresetChan)
                    Assert.Empty(srv.GetSources(2))
+                   ' Switched to another window and back, the explorer still serves its panel
+                   Assert.EndsWith("|closed", Pick(Ctl(0, "btnPreset"), "Mic 2", away:=True))
+                   Assert.Equal("Mic 2", pnlinfo(0).lblPresetChan.Text.Trim())
 
                    Pick(Ctl(1, "btnPreset"), "Phone 1", "OnNodeMouseDoubleClick")
                    Assert.True(Pump(Function() pnlinfo(1).lblActiveChan.Text.Trim() = "Phone 1"))
