@@ -2013,7 +2013,7 @@ MsgRx_DecodeGain8888:
         cCmd = (cCmd And &HF&)
         If cCmd = 10 Then
             'I KNOW THE SIZE IS LOCKED, DO IN ACTUAL INIT MSG SUB
-            Call MsgRx_ProcSysGainInitMsg()
+            Call MsgRx_ProcSysGainInitMsg(bIsDemoMsg)
             Exit Sub
         ElseIf cCmd <> 0 Then
             'Don't know what this is so, ugnore it and wait for the init msg
@@ -2072,7 +2072,7 @@ MsgRx_DecodeAdvGain8888:
     End Sub
 
     '-------------- PrsXmitMsgGrpGainInitMsg------------
-    Public Sub MsgRx_ProcSysGainInitMsg()
+    Public Sub MsgRx_ProcSysGainInitMsg(ByVal bIsDemoMsg As Boolean)
         'DESCR: we get this msg from the server in response to an info request forf the gain
         'of all channels, its ussually to do this one time. During operatio, the gain of
         'anychannel is given rarely (if ever) in this format.
@@ -2082,7 +2082,7 @@ MsgRx_DecodeAdvGain8888:
         'CALLS: Nothing
         Dim cCmd, [cType] As Byte
         ' This is called from MsgRx_DecodeAdvGain after its checksum test, so no test is done
-        ' here. The type is read at byte 3, right after the command byte of a non-demo message.
+        ' here. The type is read right after the command byte: byte 3, or 5 in a demo message.
         ' Then come count, first output and one 14-bit gain per output, capped at iNumOuts. It
         ' clears the same pending bit as a bulk MsgRx_DecodeGain, so either form completes the
         ' gain request.
@@ -2098,7 +2098,11 @@ MsgRx_DecodeAdvGain8888:
         End If
         '-----------------------------------------
         'Get the command code
-        lCurrBytePntr = 3
+        If bIsDemoMsg = True Then
+            lCurrBytePntr = 5
+        Else
+            lCurrBytePntr = 3
+        End If
         cCmd = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
         If cCmd <> 15 Then Exit Sub

@@ -43,8 +43,7 @@ Partial Public Class Setup
 			Next j
 			'Update All Other Controls To Reflect The Panels Current Status
 			Select Case Gvars.pnlinfo(index).iPanelType
-				' The fader tracking checkbox is not set in this case or the next. It keeps the
-				' state left by the panel shown before.
+				' Fader tracking is only for type 120, so these two types disable it as the others do.
 				Case 0 'Single Bus Output Panel
 					tbPanelName.MaxLength = 41
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
@@ -86,6 +85,7 @@ Partial Public Class Setup
 					End If
 					chkboxEnableOptoRelayTestBtns.Checked = False
 					chkboxEnableOptoRelayTestBtns.Enabled = False
+					chkBoxEnableFaderTracking.Enabled = False
 				' The dual bus panel locks operating mode and auto take. Its output and device
 				' lists are forced to item 0.
 				Case 10 'Dual Bus Output Panel
@@ -132,6 +132,7 @@ Partial Public Class Setup
 					End If
 					chkboxEnableOptoRelayTestBtns.Checked = False
 					chkboxEnableOptoRelayTestBtns.Enabled = False
+					chkBoxEnableFaderTracking.Enabled = False
 				Case 100 'IFB Buttonpad Templated Panel
 					tbPanelName.MaxLength = 20
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName

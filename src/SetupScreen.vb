@@ -297,9 +297,9 @@ Partial Public Class Setup
             FileIO_WritePanelConfig()
             ChangeThatRequireOptionReset = False
             ' The ElseIf chain stops at the first field that differs, so its order decides the
-            ' outcome. A button symbols change placed ahead of a gain change means the gain change
-            ' does not set the reset flag. Name, user group, channels, crosspoint gain reset and
-            ' fader tracking are never compared, so changing only those never forces a reset.
+            ' outcome. Every change that sets the reset flag comes ahead of the symbols and template
+            ' changes, which only refresh buttons. Name, user group, channels, crosspoint gain reset
+            ' and fader tracking are never compared, so changing only those never forces a reset.
             If Not oldiPanelType = pnlinfo(PnlNumToEdit).iPanelType Then
                 ChangeThatRequireOptionReset = True
             ElseIf Not oldbAllowSumming = pnlinfo(PnlNumToEdit).bAllowSumming Then
@@ -324,13 +324,13 @@ Partial Public Class Setup
                 ChangeThatRequireOptionReset = True
             ElseIf Not olditControlMode = pnlinfo(PnlNumToEdit).iControlMode Then
                 ChangeThatRequireOptionReset = True
-            ElseIf Not oldbDispBtnSymbols = pnlinfo(PnlNumToEdit).bDisplayButtonSymbols Then
-                ' A symbols or template change only refreshes buttons and does not rebuild panels.
-                Buttons_UpdateButtonTally(16383, 0, 16383)
             ElseIf Not oldiMaxGain = pnlinfo(PnlNumToEdit).iGainFaderMax Then
                 ChangeThatRequireOptionReset = True
             ElseIf Not oldiMinGain = pnlinfo(PnlNumToEdit).iGainFaderMin Then
                 ChangeThatRequireOptionReset = True
+            ElseIf Not oldbDispBtnSymbols = pnlinfo(PnlNumToEdit).bDisplayButtonSymbols Then
+                ' A symbols or template change only refreshes buttons and does not rebuild panels.
+                Buttons_UpdateButtonTally(16383, 0, 16383)
             ElseIf Not oldiBtnTemplate = pnlinfo(PnlNumToEdit).iBtnTemplate Then
                 Buttons_UpdateButtonData(16383)
                 Buttons_UpdateButtonTally(16383, 0, 16383)

@@ -462,7 +462,6 @@ ErrorHandler:
         End If
 
         tvSourceSelect.Nodes.Clear()
-        tvSourceSelect.BeginUpdate()
         tvSourceSelect.ImageList = ilTreeIcons
         ' Per the image list keys, group nodes show the closed folder (3) and the open folder (2)
         ' when selected. Channels use the note icon (0) and OFF uses the stop icon (4).
@@ -492,6 +491,7 @@ ErrorHandler:
             Exit Sub
         End If
 
+        tvSourceSelect.BeginUpdate()
         iInvalidChanFlag = 0
         Select Case iCurrentLabelSelectionType
             Case 10
@@ -515,7 +515,7 @@ ErrorHandler:
                                     sListAlpha = saInptAlphas(lListChanIndex)
                                     ' Labels starting with "{" are never listed.
                                     If sListAlpha.StartsWith("{") = False Then
-                                        With tvSourceSelect.Nodes(lSortedListIndex).Nodes.Add(sListAlpha)
+                                        With .Nodes.Add(sListAlpha)
                                             .Tag = lChan
                                             .ToolTipText = "Click left mouse button to select"
                                             .ImageIndex = 0
@@ -553,7 +553,7 @@ ErrorHandler:
                                     lListChanIndex = iaOutptSortR(lChan)
                                     sListAlpha = saOutptAlphas(lListChanIndex)
                                     If sListAlpha.StartsWith("{") = False Then
-                                        With tvSourceSelect.Nodes(lSortedListIndex).Nodes.Add(sListAlpha)
+                                        With .Nodes.Add(sListAlpha)
                                             .Tag = lChan
                                             .ToolTipText = "Click left mouse button to select"
                                             .ImageIndex = 0
@@ -589,7 +589,7 @@ ErrorHandler:
                                     lListChanIndex = iaOptoSortR(lChan)
                                     sListAlpha = saOptoAlphas(lListChanIndex)
                                     If sListAlpha.StartsWith("{") = False Then
-                                        With tvSourceSelect.Nodes(lSortedListIndex).Nodes.Add(sListAlpha)
+                                        With .Nodes.Add(sListAlpha)
                                             .Tag = lChan
                                             .ToolTipText = "Click left mouse button to select"
                                             .ImageIndex = 0
@@ -624,7 +624,7 @@ ErrorHandler:
                                     lListChanIndex = iaRelaySortR(lChan)
                                     sListAlpha = saRelayAlphas(lListChanIndex)
                                     If sListAlpha.StartsWith("{") = False Then
-                                        With tvSourceSelect.Nodes(lSortedListIndex).Nodes.Add(sListAlpha)
+                                        With .Nodes.Add(sListAlpha)
                                             .Tag = lChan
                                             .ToolTipText = "Click left mouse button to select"
                                             .ImageIndex = 0
@@ -676,6 +676,7 @@ ErrorHandler:
                        & Err.Source & vbCrLf & Err.Description
             RecordError("LoadTree", sMessage, vbOK)
         End If
+        tvSourceSelect.EndUpdate()
     End Sub
 
     ''' <summary>
