@@ -12,7 +12,7 @@ Module MsgRx
         ' and a 255 terminator.
         Dim sDbgMsg As String 'used to record the IPC error to file 
         Dim iDum As Integer
-        Dim baCRcvd(1) As Byte
+        Dim baAckMsg(1) As Byte
         '-----------------------------------------
         On Error GoTo MsgRx_CheckRecvd8888
         '------------------------------------------------
@@ -31,7 +31,7 @@ Module MsgRx
             '-------------------------------------
             If bDum And &H80 Then   ' We read a Command byte
                 '--------------------------------
-                If bDum = 255 Then  'We got a complete startup msg.
+                If bDum = gcMSG_EOM Then  'We got a complete startup msg.
                     '---------------------------
                     'Add the "CC" to the message
                     '---------------------------
@@ -41,37 +41,37 @@ Module MsgRx
                     ' checksum, and MsgRx_TestCsum takes the checksum from index lDecodeBufCount -
                     ' 1. A start byte with no case here is dropped by the reset below.
                     Select Case baDecodeBuffer(0)
-                        Case 129 'Got the login response message
+                        Case gcMSG_LOGIN 'Got the login response message
                             Call MsgRx_DecodeLogin()
-                        Case 229
+                        Case gcMSG_VERSIONINF
                             Call MsgRx_DecodeVerInfo()
-                        Case 246
+                        Case gcMSG_XMAP
                             Call MsgRx_DecodeXmap()
-                        Case 252
+                        Case gcMSG_ALPHA
                             Call MsgRx_DecodeAlpha()
-                        Case 250
+                        Case gcMSG_SLINKS
                             Call MsgRx_DecodeStLinks()
-                        Case 227
+                        Case gcMSG_GAIN
                             Call MsgRx_DecodeGain(False)
-                        Case 224
+                        Case gcMSG_ADVGAIN
                             Call MsgRx_DecodeAdvGain(False)
-                        Case 247
+                        Case gcMSG_IOTALLY
                             Call MsgRx_DecodeOptoRelayTally()
-                        Case 249
+                        Case gcMSG_IOCONFIG
                             Call MsgRx_DecodeOptoRelayConfig(False)
-                        Case 204
+                        Case gcMSG_UGROUPSDATA
                             Call MsgRx_DecodeUserGroups()
-                        Case 223
+                        Case gcMSG_DLIST
                             Call MsgRx_DecodeDlist()
-                        Case 253
+                        Case gcMSG_BTNTEMPLATE
                             Call MsgRx_DecodeBtnTemplates()
-                        Case 217
+                        Case gcMSG_DEVIDINF
                             Call MsgRx_DecodeDevIdInf()
-                        Case 203
+                        Case gcMSG_SILENCEDET
                             Call MsgRx_DecodeSilenceDetInfo()
-                        Case 128
+                        Case gcMSG_PASSWORD
                             Call MsgRx_DecodePssword()
-                        Case 130
+                        Case gcMSG_DEMOCMND
                             Call MsgRx_DecodeDemoCmnd()
                     End Select
                     '------------------
@@ -81,16 +81,16 @@ Module MsgRx
                     ' The buffer is reset after every dispatch, whether the decoder used the
                     ' message, failed its checksum or ignored it.
                     lDecodeBufCount = 0
-                ElseIf bDum = &HF5 Then 'Got a ping msg response from server
+                ElseIf bDum = gcMSG_POLL Then 'Got a ping msg response from server
                     ' A ping is answered at once with the single byte &HF4, and only the first
-                    ' element of baCRcvd is sent. Control bytes never touch baDecodeBuffer, so
+                    ' element of baAckMsg is sent. Control bytes never touch baDecodeBuffer, so
                     ' they can arrive in the middle of a message without breaking it.
-                    baCRcvd(0) = &HF4
-                    iDum = sockClient.Write(baCRcvd, 1)
+                    baAckMsg(0) = gcMSG_ACK
+                    iDum = sockClient.Write(baAckMsg, 1)
                     If iDum = -1 Then 'Send the ACK to the server.
                         MsgBox(sockClient.LastErrorString, vbExclamation)
                     End If
-                ElseIf bDum = &HF4 Then 'Got a Ack of Ping from server
+                ElseIf bDum = gcMSG_ACK Then 'Got a Ack of Ping from server
                     'We now know that the server is reachable, thus the "temp" status value is now good.
                     sysinfo.iTempServerConnectionStatus = 1
                 ElseIf bDum = &HF3 Then 'Got a Ack of ConnectionAsCENP msg from server
@@ -116,15 +116,15 @@ Module MsgRx
                     '-----------------------
                     baDecodeBuffer(lDecodeBufCount) = bDum
                     lDecodeBufCount = lDecodeBufCount + 1
-                    ' &H30D40 is 200000. The byte is written before the count is checked, so
+                    ' gcDECODEBUF_SIZE is 200000. The byte is written before the count is checked, so
                     ' baDecodeBuffer must have index 200000 (at least 200001 elements). The 255
                     ' terminator can also land at that index.
-                    If lDecodeBufCount > &H30D40 Then
+                    If lDecodeBufCount > gcDECODEBUF_SIZE Then
                         'We've filled up the buffer to the max
                         'This can overflow, so we're stuck. dump the msg.
                         baDecodeBuffer(0) = 0
                         lDecodeBufCount = 0
-                        Call RecordError("MsgRx_CheckRecvd", "A Decode Bufferflow Occured. Data Was Lost!", 1)
+                        Call RecordError("MsgRx_CheckRecvd", "A Decode Bufferflow Occured. Data Was Lost!", scERROR)
                     End If
                 Else    'Looks like we got out of buffer sync.
                     '-----------------------------------------
@@ -145,7 +145,7 @@ MsgRx_CheckRecvd8888:
             ' so nothing is logged.
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_CheckRecvd", sDbgMsg, 1)
+            RecordError("MsgRx_CheckRecvd", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -166,28 +166,28 @@ MsgRx_CheckRecvd8888:
         On Error GoTo MsgRx_DecodeLogin8888
         '-------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeLogin", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeLogin", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
         If lDecodeBufCount <> 4 Then
             'The msg is the wrong size. ERROR
-            RecordError("MsgRx_DecodeLogin", "Incorrect Msg Length(" & lDecodeBufCount & ")", 1)
+            RecordError("MsgRx_DecodeLogin", "Incorrect Msg Length(" & lDecodeBufCount & ")", scERROR)
         End If
         '-----------------------------------------
         'Get the command code
         iCode = MsgRx_RxDecode14bInt(1)
         '-----------------------------------------
-        If iCode = 100 Then
+        If iCode = gcSERVER_LOGINREQ Then
             'Ok, record the resp, and tell the system to start polling the server after a short delay
             Call MsgTx_LoadLogin() 'retransmit the login here
             'Immediately start requesting information the server needs to update the control panel
             Call MsgTx_LoadInfoRequest(&H3FFF&, &H3FFF&)
             ' Only code 100 sends the login again and asks for the panel data. Any other code that
             ' passes the checksum only marks the connection good.
-            iInfReqMsgSpacingCounter = 600
+            iInfReqMsgSpacingCounter = gcINFREQPACE_RESET
             'Record the log item
-            FileIO.RecordSysLogItem("MsgRx_DecodeLogin", "Recvd Server Login Msg", 0)
+            FileIO.RecordSysLogItem("MsgRx_DecodeLogin", "Recvd Server Login Msg", eLogMessageType.scINFO)
         End If
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
@@ -198,7 +198,7 @@ MsgRx_DecodeLogin8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeLogin", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeLogin", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -209,7 +209,7 @@ MsgRx_DecodeLogin8888:
         'ALTERS:bWaitingForServerPasswordOK bDisplaySetupDialog
         'CALLED BY: Ntwk_CheckRcvd
         'CALLS: Nothing
-        Dim bDum, cChr, cNak As Byte
+        Dim bDum, cChr, cPwdState As Byte
         ' Layout: status byte at 1, text length at 2, then that many text bytes and the checksum.
         ' Status 21 is logged as accepted and 20 as rejected, and any other status clears both
         ' flags. The length is a single data byte, so the text is at most 127 characters.
@@ -220,13 +220,13 @@ MsgRx_DecodeLogin8888:
         On Error GoTo MsgRx_DecodePssword8888
         '-------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodePssword", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodePssword", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
         'Get the command code
         lCurrBytePntr = 1
-        cNak = baDecodeBuffer(lCurrBytePntr)
+        cPwdState = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
         '-----------------------------------------
         'Get the message, if any
@@ -244,22 +244,22 @@ MsgRx_DecodeLogin8888:
         End If
         '-----------------------------------------
         'Now, what are we supposed to do about it
-        If cNak = 21 Then
+        If cPwdState = gcPASSWORD_ACCEPTED Then
             'We are all done
             'bDisplaySetupDialog = True and bWaitingForServerPasswordOK = False to end the process
             If bWaitingForServerPasswordOK = True Then
                 bWaitingForServerPasswordOK = False
                 bDisplaySetupDialog = True
-                FileIO.RecordSysLogItem("MsgRx_DecodePssword", "Login password was accepted by the server", 0)
+                FileIO.RecordSysLogItem("MsgRx_DecodePssword", "Login password was accepted by the server", eLogMessageType.scINFO)
             Else
                 ' An accept that arrives while no password reply is awaited turns the setup dialog
                 ' flag off instead of on.
                 bDisplaySetupDialog = False
             End If
-        ElseIf cNak = 20 Then
+        ElseIf cPwdState = gcPASSWORD_REJECTED Then
             If bWaitingForServerPasswordOK = True Then
                 bWaitingForServerPasswordOK = False
-                FileIO.RecordSysLogItem("MsgRx_DecodePssword", "Login password was rejected by the server", 0)
+                FileIO.RecordSysLogItem("MsgRx_DecodePssword", "Login password was rejected by the server", eLogMessageType.scINFO)
                 MsgBox("Supplied Password Was Rejected By The Server", vbInformation)
             End If
             bDisplaySetupDialog = False
@@ -278,7 +278,7 @@ MsgRx_DecodePssword8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodePssword", sDbgMsg, 1)
+            RecordError("MsgRx_DecodePssword", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -305,7 +305,7 @@ MsgRx_DecodePssword8888:
         On Error GoTo MsgRx_DecodeUserGroups8888
         '-------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeUserGroups", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeUserGroups", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -318,8 +318,8 @@ MsgRx_DecodePssword8888:
         iGrps = MsgRx_RxDecode14bInt(lCurrBytePntr)
         '------------------------------
         lCurrBytePntr = lCurrBytePntr + 2
-        If iGrps > 1024 Then
-            iGrps = 1024
+        If iGrps > gcMAXUSERGROUPS Then
+            iGrps = gcMAXUSERGROUPS
         End If
         '--------------------------------------------
         iSi = MsgRx_RxDecode14bInt(lCurrBytePntr)
@@ -333,7 +333,7 @@ MsgRx_DecodePssword8888:
             ' This check comes before groups.Init, so a rejected message leaves the previous
             ' tables in place.
             Call RecordError("MsgRx_DecodeUserGroups", _
-                "Invalid First (" & (iSi + 1) & ") Group In Message", 1)
+                "Invalid First (" & (iSi + 1) & ") Group In Message", scERROR)
             Exit Sub
         End If
         ' A count of 0 makes every ReDim (-1) an empty array, and the group loop does not run.
@@ -386,22 +386,22 @@ MsgRx_DecodePssword8888:
                 'Decide what member list to put it
                 'into.
                 '---------------------------------
-                If iTyp = 11 Then
+                If iTyp = gcSPINDLISTS Then
                     ' Member types 11, 21, 31 and 41 go to the input, output, opto and relay
                     ' lists. Any other type is read and dropped, so the byte pointer stays
                     ' aligned.
                     ReDim Preserve iaMX(iMX)
                     iaMX(iMX) = iDum
                     iMX = iMX + 1
-                ElseIf iTyp = 21 Then
+                ElseIf iTyp = gcSPOUTDLISTS Then
                     ReDim Preserve iaMO(iMO)
                     iaMO(iMO) = iDum
                     iMO = iMO + 1
-                ElseIf iTyp = 31 Then
+                ElseIf iTyp = gcSPOPTODLISTS Then
                     ReDim Preserve iaMI(iMI)
                     iaMI(iMI) = iDum
                     iMI = iMI + 1
-                ElseIf iTyp = 41 Then
+                ElseIf iTyp = gcSPRELAYDLISTS Then
                     ReDim Preserve iaMS(iMS)
                     iaMS(iMS) = iDum
                     iMS = iMS + 1
@@ -445,7 +445,7 @@ MsgRx_DecodePssword8888:
         For iCnt = 0 To iGrps - 1
             iDum = iaUgroupSort(iCnt)
             If iDum > iGrps - 1 Then
-                Call RecordError("MsgRx_DecodeUserGroups", "Chan Error Creating Reverse Sort Table", 1)
+                Call RecordError("MsgRx_DecodeUserGroups", "Chan Error Creating Reverse Sort Table", scERROR)
                 Exit Sub
             End If
             ' The reverse table maps a group to its alphabetic position. Example: names c, a, b
@@ -464,7 +464,7 @@ MsgRx_DecodePssword8888:
         End If
         '-----------------------------------------
         FileIO.RecordSysLogItem("MsgRx_DecodeUserGroups", _
-            "User Groups data was recvd from the server", 0)
+            "User Groups data was recvd from the server", eLogMessageType.scINFO)
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
         Exit Sub
@@ -474,7 +474,7 @@ MsgRx_DecodeUserGroups8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeUserGroups", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeUserGroups", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -501,7 +501,7 @@ MsgRx_DecodeUserGroups8888:
         On Error GoTo MsgRx_DecodeDlist8888
         '-------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeDlist", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeDlist", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -528,29 +528,29 @@ MsgRx_DecodeUserGroups8888:
         '-----------------------------------------
         If iIndex <> 0 Then
             Call RecordError("MsgRx_DecodeDlist", _
-                "Invalid First (" & (iIndex + 1) & ") Group In Message", 1)
+                "Invalid First (" & (iIndex + 1) & ") Group In Message", scERROR)
             Exit Sub
         End If
         ' Counts above 1024 are cut to 1024, and the lists beyond that are not read.
-        If iGrps > 1024 Then
-            iGrps = 1024
+        If iGrps > gcMAXDLISTS Then
+            iGrps = gcMAXDLISTS
         End If
-        If cMtyp = 11 Then      'Input Display List
+        If cMtyp = gcSPINDLISTS Then      'Input Display List
             ReDim Idlist(iGrps - 1)
             ReDim saIdlistAlphas(iGrps - 1)
             ReDim iaIdlistSort(iGrps - 1)
             ReDim iaIdlistSortR(iGrps - 1)
-        ElseIf cMtyp = 21 Then  'Output Display List
+        ElseIf cMtyp = gcSPOUTDLISTS Then  'Output Display List
             ReDim Odlist(iGrps - 1)
             ReDim saOdlistAlphas(iGrps - 1)
             ReDim iaOdlistSort(iGrps - 1)
             ReDim iaOdlistSortR(iGrps - 1)
-        ElseIf cMtyp = 31 Then  'Opto Display List
+        ElseIf cMtyp = gcSPOPTODLISTS Then  'Opto Display List
             ReDim OPdlist(iGrps - 1)
             ReDim saOPdlistAlphas(iGrps - 1)
             ReDim iaOPdlistSort(iGrps - 1)
             ReDim iaOPdlistSortR(iGrps - 1)
-        ElseIf cMtyp = 41 Then  'Relay Display List 
+        ElseIf cMtyp = gcSPRELAYDLISTS Then  'Relay Display List 
             ReDim Rdlist(iGrps - 1)
             ReDim saRdlistAlphas(iGrps - 1)
             ReDim iaRdlistSort(iGrps - 1)
@@ -560,17 +560,17 @@ MsgRx_DecodeUserGroups8888:
             ' are.
             Exit Sub
         End If
-        If cMtyp = 11 Then
-            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Input Display List data was recvd from the server", 0)
+        If cMtyp = gcSPINDLISTS Then
+            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Input Display List data was recvd from the server", eLogMessageType.scINFO)
             lInfoReqBits3 = (lInfoReqBits3 And Not 16)
-        ElseIf cMtyp = 21 Then
-            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Output Display List data was recvd from the server", 0)
+        ElseIf cMtyp = gcSPOUTDLISTS Then
+            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Output Display List data was recvd from the server", eLogMessageType.scINFO)
             lInfoReqBits3 = (lInfoReqBits3 And Not 32)
-        ElseIf cMtyp = 31 Then
-            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Opto Display List data was recvd from the server", 0)
+        ElseIf cMtyp = gcSPOPTODLISTS Then
+            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Opto Display List data was recvd from the server", eLogMessageType.scINFO)
             lInfoReqBits3 = (lInfoReqBits3 And Not 64)
-        ElseIf cMtyp = 41 Then
-            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Relay Display List data was recvd from the server", 0)
+        ElseIf cMtyp = gcSPRELAYDLISTS Then
+            FileIO.RecordSysLogItem("MsgRx_DecodeDlist", "Relay Display List data was recvd from the server", eLogMessageType.scINFO)
             lInfoReqBits3 = (lInfoReqBits3 And Not 128)
         End If
         '-----------------------------------------
@@ -602,7 +602,7 @@ MsgRx_DecodeUserGroups8888:
             '-------------------------
             'Load up moved data
             '-------------------------
-            If cMtyp = 11 Then  'Input Display List
+            If cMtyp = gcSPINDLISTS Then  'Input Display List
                 Call Util_SortArray(iaMX, iaInptSortR)
                 Idlist(iCnt).iChanCount = iItmCnt
                 Idlist(iCnt).chan = iaMX
@@ -610,19 +610,19 @@ MsgRx_DecodeUserGroups8888:
                 ' The sort table starts as the identity here and is reordered by Util_SortArray
                 ' after the loop.
                 iaIdlistSort(iCnt) = iCnt
-            ElseIf cMtyp = 21 Then  'Output Display List
+            ElseIf cMtyp = gcSPOUTDLISTS Then  'Output Display List
                 Call Util_SortArray(iaMX, iaOutptSortR)
                 Odlist(iCnt).iChanCount = iItmCnt
                 Odlist(iCnt).chan = iaMX
                 saOdlistAlphas(iCnt) = sName
                 iaOdlistSort(iCnt) = iCnt
-            ElseIf cMtyp = 31 Then  'Opto Display List
+            ElseIf cMtyp = gcSPOPTODLISTS Then  'Opto Display List
                 Call Util_SortArray(iaMX, iaOptoSortR)
                 OPdlist(iCnt).iChanCount = iItmCnt
                 OPdlist(iCnt).chan = iaMX
                 saOPdlistAlphas(iCnt) = sName
                 iaOPdlistSort(iCnt) = iCnt
-            ElseIf cMtyp = 41 Then  'Relay Display List 
+            ElseIf cMtyp = gcSPRELAYDLISTS Then  'Relay Display List 
                 Call Util_SortArray(iaMX, iaRelaySortR)
                 Rdlist(iCnt).iChanCount = iItmCnt
                 Rdlist(iCnt).chan = iaMX
@@ -633,18 +633,18 @@ MsgRx_DecodeUserGroups8888:
         '------------------------------------------------
         'Sort the alpha list and create the revers index tables
         '----------------------------------------------
-        If cMtyp = 11 Then
+        If cMtyp = gcSPINDLISTS Then
             ' The sort must come before the reverse table, because the reverse table is built from
             ' the final order.
             Call Util_SortArray(iaIdlistSort, saIdlistAlphas, saIdlistAlphas)
             Call Util_UpdateRevSortTable(iaIdlistSortR, iaIdlistSort)
-        ElseIf cMtyp = 21 Then
+        ElseIf cMtyp = gcSPOUTDLISTS Then
             Call Util_SortArray(iaOdlistSort, saOdlistAlphas, saOdlistAlphas)
             Call Util_UpdateRevSortTable(iaOdlistSortR, iaOdlistSort)
-        ElseIf cMtyp = 31 Then
+        ElseIf cMtyp = gcSPOPTODLISTS Then
             Call Util_SortArray(iaOPdlistSort, saOPdlistAlphas, saOPdlistAlphas)
             Call Util_UpdateRevSortTable(iaOPdlistSortR, iaOPdlistSort)
-        ElseIf cMtyp = 41 Then
+        ElseIf cMtyp = gcSPRELAYDLISTS Then
             Call Util_SortArray(iaRdlistSort, saRdlistAlphas, saRdlistAlphas)
             Call Util_UpdateRevSortTable(iaRdlistSortR, iaRdlistSort)
         End If
@@ -655,7 +655,7 @@ MsgRx_DecodeUserGroups8888:
             ' Once iStatus is 1, every display list message re-sorts the group lists. Before that,
             ' only the relay list (type 41) triggers the sort.
             groups.SortDlists()
-        ElseIf cMtyp = 41 Then  '*4 is the last msg supported by the Modebus svr in this xtion
+        ElseIf cMtyp = gcSPRELAYDLISTS Then  '*4 is the last msg supported by the Modebus svr in this xtion
             groups.SortDlists()
         End If
         'We got a valid message. connection must be good
@@ -667,7 +667,7 @@ MsgRx_DecodeDlist8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeDlist", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeDlist", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -693,7 +693,7 @@ MsgRx_DecodeDlist8888:
         On Error GoTo MsgRx_DecodeXmap8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeXmap", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeXmap", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -731,21 +731,21 @@ MsgRx_DecodeDlist8888:
             bClp = False
         End If
         If Not (cTyp = 0) And Not (cTyp = 10) Then
-            Call RecordError("MsgRx_DecodeXmap", "Invalid MsgType Value(" & cTyp & ")", 1)
+            Call RecordError("MsgRx_DecodeXmap", "Invalid MsgType Value(" & cTyp & ")", scERROR)
             Exit Sub
         End If
         '---------------------------------
         'Make sure we are scanning outputs
         '---------------------------------
-        If iSi >= 8192 Then
-            Call RecordError("MsgRx_DecodeXmap", "Invalid First Outpt Value(" & (iSi + 1) & ")", 1)
+        If iSi >= gcMAXOUTCHANS Then
+            Call RecordError("MsgRx_DecodeXmap", "Invalid First Outpt Value(" & (iSi + 1) & ")", scERROR)
             Exit Sub
         End If
         '--------------------------------
         'Make sure the length is cool
         '--------------------------------
-        If iLen > 8192 Then
-            Call RecordError("MsgRx_DecodeXmap", "Invalid Outpt Count Value(" & iLen & ")", 1)
+        If iLen > gcMAXOUTCHANS Then
+            Call RecordError("MsgRx_DecodeXmap", "Invalid Outpt Count Value(" & iLen & ")", scERROR)
             Exit Sub
         End If
         '-------------------------------------------------------------------------------
@@ -754,18 +754,18 @@ MsgRx_DecodeDlist8888:
         iDum = iSi + iLen
         ' Example: first output 100 and count 50 give 150, so outputs 100 to 149 are written. The
         ' end may not pass 8192.
-        If iDum > 8192 Then
-            Call RecordError("MsgRx_DecodeXmap", "Invalid Outpt First/Count Values(" & iLen & "/" & (iSi + 1) & ")", 1)
+        If iDum > gcMAXOUTCHANS Then
+            Call RecordError("MsgRx_DecodeXmap", "Invalid Outpt First/Count Values(" & iLen & "/" & (iSi + 1) & ")", scERROR)
             Exit Sub
         End If
         '-------------------------------------------------------------------------------
         'Outputs message should not be higher than allocated space in the global array
         '-------------------------------------------------------------------------------
         If iDum > xmap.iOutptCount Then
-            Call RecordError("MsgRx_DecodeXmap", "Xmap resized for " & (iSi + 1 + iLen) & " Outputs", 1)
+            Call RecordError("MsgRx_DecodeXmap", "Xmap resized for " & (iSi + 1 + iLen) & " Outputs", scERROR)
             ' xmap grows when the range passes its current size. The resize is logged through
             ' RecordError but decoding goes on.
-            Call xmap.Resize(8192, iDum)
+            Call xmap.Resize(gcMAXINCHANS, iDum)
         End If
         iLen = iSi + iLen - 1
         '-------------------------------------------------------------------------------------------
@@ -856,7 +856,7 @@ MsgRx_DecodeDlist8888:
                 If sysinfo.iStatus <> 0 Then
                     iActiveSrcIndex = 0
                     Call Panels_UpdateActiveChannel(&H3FFF, iCnt, &H3FFF, 3)
-                    Call Buttons_UpdateButtonTally(&H3FFF, 1, iCnt)
+                    Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_XPOINT, iCnt)
                 End If
             End If
             '---------------------------------------------------------------------------------
@@ -870,11 +870,11 @@ MsgRx_DecodeDlist8888:
             If sysinfo.iStatus <> 0 Then
                 iActiveSrcIndex = 0
                 Call Panels_UpdateActiveChannel(&H3FFF, &H3FFF, &H3FFF, 3)
-                Call Buttons_UpdateButtonTally(&H3FFF, 1, &H3FFF)
+                Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_XPOINT, &H3FFF)
             End If
             'Mark the group as done.
             lInfoReqBits1 = (lInfoReqBits1 And Not 128)
-            FileIO.RecordSysLogItem("MsgRx_DecodeXmap", "Xpoint Map data was recvd from the server", 0)
+            FileIO.RecordSysLogItem("MsgRx_DecodeXmap", "Xpoint Map data was recvd from the server", eLogMessageType.scINFO)
         End If
         '-----------------------------------
         'If got past the crc's we know we have a good connection
@@ -886,7 +886,7 @@ MsgRx_DecodeXmap8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeXmap", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeXmap", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -898,14 +898,14 @@ MsgRx_DecodeXmap8888:
         'ALTERS: File Based Error Logs
         'CALLED BY: Ntwk_CheckRcvd
         'CALLS: Nothing
-        Dim cChr, cMtyp, cSize, cMamt, cSsiz, cNak As Byte
+        Dim cChr, cMtyp, cSize, cMamt, cSsiz, cLabelChr As Byte
         ' Layout: type at 1 (10 input, 20 output, 30 opto, 40 relay), label size at 2, label count
         ' at 3, first label at 5. Each label is then its characters followed by a 14-bit channel
         ' id. All four types allow up to 8192 labels of exactly 8 characters, sent in one message
         ' starting at 0.
-        Dim iSi, iDum, iGrpCnt, iNmbr As Integer
+        Dim iSi, iDum, iMaxLabels, iNmbr As Integer
         Dim iCnt, iLab, iCnt2, iLab2 As Integer, sSave As String, iSave As Integer
-        Dim iaPntr() As Integer, iaSpntr() As Integer, saAlhas() As String
+        Dim iaPntr() As Integer, iaSpntr() As Integer, saAlphas() As String
         Dim sDbgMsg As String 'used to record the IPC error to file 
         Dim lCurrBytePntr As Long
         Dim bTemp As Boolean
@@ -913,7 +913,7 @@ MsgRx_DecodeXmap8888:
         On Error GoTo MsgRx_DecodeAlpha8888
         '--------------------------------
         If MsgRx_TestCsum = False Then
-            Call RecordError("MsgRx_DecodeAlpha", "Checksum Failure", 1)
+            Call RecordError("MsgRx_DecodeAlpha", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -937,30 +937,30 @@ MsgRx_DecodeXmap8888:
         Select Case cMtyp
             'Select the command. This determines the max # of Labels, and the expected string size.
             'All MAX INPUT/OUTPUT "alpha labels" lists are always dimensioned to the maximum possible size
-            Case 10   'Input Alpha Labels
+            Case gcALPHAS_INPT   'Input Alpha Labels
                 '------------------------------
                 'Switching to All Labels (inputs, outputs, opto, relay) are always 8 Chars
                 '------------------------------
-                iGrpCnt = 8192
-                cSsiz = 8
-            Case 20   'Output Alpha Labels
+                iMaxLabels = gcMAXINCHANS
+                cSsiz = gcSYSTEMLABEL_SIZE
+            Case gcALPHAS_OUTPT   'Output Alpha Labels
                 '------------------------------
                 'Switching to All Labels (inputs, outputs, opto, relay) are always 8 Chars
                 '------------------------------
-                iGrpCnt = 8192
-                cSsiz = 8
-            Case 30   'Opto Alpha Labels
+                iMaxLabels = gcMAXOUTCHANS
+                cSsiz = gcSYSTEMLABEL_SIZE
+            Case gcALPHAS_OPTO   'Opto Alpha Labels
                 '------------------------------
                 'Switching to All Labels (inputs, outputs, opto, relay) are always 8 Chars
                 '------------------------------
-                iGrpCnt = 8192
-                cSsiz = 8
-            Case 40   'Relay Alpha Labels
+                iMaxLabels = gcMAXOPTOS
+                cSsiz = gcSYSTEMLABEL_SIZE
+            Case gcALPHAS_RELAY   'Relay Alpha Labels
                 '------------------------------
                 'Switching to All Labels (inputs, outputs, opto, relay) are always 8 Chars
                 '------------------------------
-                iGrpCnt = 8192
-                cSsiz = 8
+                iMaxLabels = gcMAXRELAYS
+                cSsiz = gcSYSTEMLABEL_SIZE
             Case Else
                 'unused alhas requested from server or invalid info
                 Exit Sub
@@ -969,11 +969,11 @@ MsgRx_DecodeXmap8888:
         'make sure the label count is OK
         '--------------------------------
         If iNmbr < 1 Then
-            Call RecordError("MsgRx_DecodeAlpha", "No Labels Included In The Messge", 1)
+            Call RecordError("MsgRx_DecodeAlpha", "No Labels Included In The Messge", scERROR)
             Exit Sub
-        ElseIf iNmbr > iGrpCnt Then
+        ElseIf iNmbr > iMaxLabels Then
             Call RecordError("MsgRx_DecodeAlpha", "Invalid Label Count(" & _
-                iNmbr & ") In Messge", 1)
+                iNmbr & ") In Messge", scERROR)
             Exit Sub
         End If
         '----------------------------------------------
@@ -981,7 +981,7 @@ MsgRx_DecodeXmap8888:
         '-------------------------------------------------
         If cSize <> cSsiz Then
             Call RecordError("MsgRx_DecodeAlpha", "Invalid Label Size (" & _
-                cSize & ") In Message", 1)
+                cSize & ") In Message", scERROR)
             Exit Sub
         End If
         '--------------------------
@@ -989,13 +989,13 @@ MsgRx_DecodeXmap8888:
         '--------------------------
         If iSi <> 0 Then
             Call RecordError("MsgRx_DecodeAlpha", "Invalid First (" & (iSi + 1) & _
-                ") Label In Message", 1)
+                ") Label In Message", scERROR)
             Exit Sub
         End If
         '---------------------------
         'Init The Local Temp Arrays
         '---------------------------
-        ReDim saAlhas(iNmbr)
+        ReDim saAlphas(iNmbr)
         ReDim iaPntr(iNmbr)
         ReDim iaSpntr(iNmbr)
         '************************************************************************************
@@ -1009,14 +1009,14 @@ MsgRx_DecodeXmap8888:
             '----------------------
             'Prep for next alpha
             '----------------------
-            saAlhas(iSi) = ""
+            saAlphas(iSi) = ""
             '---------------------------
             'get the truncated alpha
             '---------------------------
             For cChr = 1 To cSize
-                cNak = baDecodeBuffer(lCurrBytePntr)
+                cLabelChr = baDecodeBuffer(lCurrBytePntr)
                 lCurrBytePntr = lCurrBytePntr + 1
-                saAlhas(iSi) = saAlhas(iSi) & ChrW(cNak)
+                saAlphas(iSi) = saAlphas(iSi) & ChrW(cLabelChr)
             Next cChr
             '---------------------------
             'get the associated page num
@@ -1031,14 +1031,14 @@ MsgRx_DecodeXmap8888:
             For iLab = iCnt + 1 To iNmbr - 1
                 ' Labels and ids are swapped together, so after the sort iaPntr(k) is the id of
                 ' the k-th label in case-insensitive order.
-                If UCase(saAlhas(iCnt)) > UCase(saAlhas(iLab)) Then
+                If UCase(saAlphas(iCnt)) > UCase(saAlphas(iLab)) Then
                     'record the swapped info
-                    sSave = saAlhas(iCnt)
+                    sSave = saAlphas(iCnt)
                     iSave = iaPntr(iCnt)
                     'do the swap
-                    saAlhas(iCnt) = saAlhas(iLab)
+                    saAlphas(iCnt) = saAlphas(iLab)
                     iaPntr(iCnt) = iaPntr(iLab)
-                    saAlhas(iLab) = sSave
+                    saAlphas(iLab) = sSave
                     iaPntr(iLab) = iSave
                 End If
             Next iLab
@@ -1048,8 +1048,8 @@ MsgRx_DecodeXmap8888:
         '-----------------------------------------
         For iCnt = 0 To iNmbr - 1
             iDum = iaPntr(iCnt)
-            If iDum >= iGrpCnt Then
-                Call RecordError("MsgRx_DecodeAlpha", "Chan Error Creating Reverse Sort Table", 1)
+            If iDum >= iMaxLabels Then
+                Call RecordError("MsgRx_DecodeAlpha", "Chan Error Creating Reverse Sort Table", scERROR)
                 Exit Sub
             End If
             ' The reverse table maps an id to its position. Example: DRUM, BASS, CUE with ids 0,
@@ -1064,14 +1064,14 @@ MsgRx_DecodeXmap8888:
         'and this makes space for the NULL term
         '---------------------------------------
         Select Case cMtyp
-            Case 10   'Input Alpha Labels
+            Case gcALPHAS_INPT   'Input Alpha Labels
                 lInfoReqBits1 = (lInfoReqBits1 And Not 256)
                 ' ReDim Preserve keeps existing channel data up to the new count and drops
                 ' channels beyond it.
                 ReDim Preserve inchan(iNmbr - 1)
-                ' The global takes the same array object as saAlhas, so the Off entry written
+                ' The global takes the same array object as saAlphas, so the Off entry written
                 ' below lands in the global table.
-                saInptAlphas = saAlhas
+                saInptAlphas = saAlphas
                 iaInptSort = iaPntr
                 iaInptSortR = iaSpntr
                 ' iNumIns counts real inputs only. The Off entry at index iNmbr is outside that
@@ -1081,53 +1081,53 @@ MsgRx_DecodeXmap8888:
                 saInptAlphas(iNmbr) = "  Off   "
                 ' The Off entry maps to &H3FFF and always sits last in the order, after every real
                 ' label, because it was not part of the sort.
-                iaInptSort(iNmbr) = &H3FFF
+                iaInptSort(iNmbr) = gcNOTDEFINED
                 iaInptSortR(iNmbr) = iNmbr
-                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Input Alpha Labels data was recvd from the server", 0)
+                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Input Alpha Labels data was recvd from the server", eLogMessageType.scINFO)
                 If sysinfo.iStatus <> 0 Then
                     Call Panels_UpdatePanelAlphas(cMtyp)
                     Call Buttons_UpdateButtonData(&H3FFF)
                 End If
-            Case 20   'Output Alpha Labels
+            Case gcALPHAS_OUTPT   'Output Alpha Labels
                 lInfoReqBits1 = (lInfoReqBits1 And Not 512)
                 ReDim Preserve outchan(iNmbr - 1)
-                saOutptAlphas = saAlhas
+                saOutptAlphas = saAlphas
                 iaOutptSort = iaPntr
                 iaOutptSortR = iaSpntr
                 sysinfo.iNumOuts = iNmbr
                 'add the SELECT_ITEM
                 saOutptAlphas(iNmbr) = "  Off   "
-                iaOutptSort(iNmbr) = &H3FFF&
+                iaOutptSort(iNmbr) = gcNOTDEFINED
                 iaOutptSortR(iNmbr) = iNmbr
-                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Output Alpha Labels data was recvd from the server", 0)
+                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Output Alpha Labels data was recvd from the server", eLogMessageType.scINFO)
                 If sysinfo.iStatus <> 0 Then
                     Call Panels_UpdatePanelAlphas(cMtyp)
                     Call Buttons_UpdateButtonData(&H3FFF)
                 End If
-            Case 30   'Opto Alpha Labels
+            Case gcALPHAS_OPTO   'Opto Alpha Labels
                 lInfoReqBits1 = (lInfoReqBits1 And Not 16777216)
                 ReDim Preserve optocfg(iNmbr - 1)
                 For iLab = 0 To iNmbr - 1
                     optocfg(iLab).iMomTimer = 0 'This is expected to be overwritten when a confi msg is recvd
                 Next iLab
                 sysinfo.iNumOptos = iNmbr
-                saOptoAlphas = saAlhas
+                saOptoAlphas = saAlphas
                 iaOptoSort = iaPntr
                 iaOptoSortR = iaSpntr
                 'add the NO_CTL_OPTO item
                 saOptoAlphas(iNmbr) = "  None  "
-                iaOptoSort(iNmbr) = &H3FFF
+                iaOptoSort(iNmbr) = gcNOTDEFINED
                 iaOptoSortR(iNmbr) = iNmbr
-                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Opto Alpha Labels data was recvd from the server", 0)
+                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Opto Alpha Labels data was recvd from the server", eLogMessageType.scINFO)
                 If sysinfo.iStatus <> 0 Then
                     Call Panels_UpdatePanelAlphas(cMtyp)
                     Call Buttons_UpdateButtonData(&H3FFF)
                 End If
-            Case 40   'Relay Alpha Labels
+            Case gcALPHAS_RELAY   'Relay Alpha Labels
                 lInfoReqBits1 = (lInfoReqBits1 And Not 33554432)
                 ' Relays get no extra entry. The local arrays are trimmed to the label count
                 ' before they are handed over.
-                ReDim Preserve saAlhas(iNmbr - 1)
+                ReDim Preserve saAlphas(iNmbr - 1)
                 ReDim Preserve iaPntr(iNmbr - 1)
                 ReDim Preserve iaSpntr(iNmbr - 1)
                 ReDim Preserve relaycfg(iNmbr - 1)
@@ -1135,10 +1135,10 @@ MsgRx_DecodeXmap8888:
                     relaycfg(iLab).iMomTimer = 0 'This is expected to be overwritten when a confi msg is recvd
                 Next iLab
                 sysinfo.iNumRelays = iNmbr
-                saRelayAlphas = saAlhas
+                saRelayAlphas = saAlphas
                 iaRelaySort = iaPntr
                 iaRelaySortR = iaSpntr
-                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Relay Alpha Labels data was recvd from the server", 0)
+                FileIO.RecordSysLogItem("MsgRx_DecodeAlpha", "Relay Alpha Labels data was recvd from the server", eLogMessageType.scINFO)
                 If sysinfo.iStatus <> 0 Then
                     Call Panels_UpdatePanelAlphas(cMtyp)
                     Call Buttons_UpdateButtonData(&H3FFF)
@@ -1154,7 +1154,7 @@ MsgRx_DecodeAlpha8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeAlpha", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeAlpha", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -1171,14 +1171,14 @@ MsgRx_DecodeAlpha8888:
         ' Layout: type at 1 (10 inputs, 20 outputs), count at 2, first at 4, then one link byte
         ' per channel. The count must equal the current inchan or outchan length, which
         ' MsgRx_DecodeAlpha sets from the label count. A message that does not match is rejected.
-        Dim iCnt, iSi, iCnt2, iMtyp, iCount As Integer
+        Dim iCnt, iSi, iCnt2, iMaxCount, iCount As Integer
         Dim sDbgMsg As String 'used to record the IPC error to file 
         Dim lCurrBytePntr As Long
         '-----------------------------------------
         On Error GoTo MsgRx_DecodeStLinks8888
         '-------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeStLinks", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeStLinks", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -1190,14 +1190,14 @@ MsgRx_DecodeAlpha8888:
         'Get the total number of items for EC10 or ECS11
         Select Case cCmd
             Case 10   'stereo i/p links
-                iMtyp = 8192
+                iMaxCount = gcMAXINCHANS
                 iCount = inchan.Length
             Case 20   'stereo o/p links
-                iMtyp = 8192
+                iMaxCount = gcMAXOUTCHANS
                 iCount = outchan.Length
             Case Else
                 Call RecordError("MsgRx_DecodeStLinks", _
-                    "Invalid Stereo Link Msg Type(" & cCmd, 1)
+                    "Invalid Stereo Link Msg Type(" & cCmd, scERROR)
                 Exit Sub
         End Select
         '----------------------------------------------
@@ -1213,15 +1213,15 @@ MsgRx_DecodeAlpha8888:
         'Make sure the count looks OK
         If iCnt < 1 Then
             Call RecordError("MsgRx_DecodeStLinks", _
-                "No Stereo Links Included In The Messge", 1)
+                "No Stereo Links Included In The Messge", scERROR)
             Exit Sub
-        ElseIf iCnt > iMtyp Then
+        ElseIf iCnt > iMaxCount Then
             Call RecordError("MsgRx_DecodeStLinks", _
-                "Invalid Stereo Link Count(" & iCnt & ") In Messge", 1)
+                "Invalid Stereo Link Count(" & iCnt & ") In Messge", scERROR)
             Exit Sub
         ElseIf iCnt <> iCount Then
             Call RecordError("MsgRx_DecodeStLinks", _
-                "Invalid Stereo Link Count(" & iCnt & ") In Messge", 1)
+                "Invalid Stereo Link Count(" & iCnt & ") In Messge", scERROR)
             Exit Sub
         End If
         '----------------------------
@@ -1229,7 +1229,7 @@ MsgRx_DecodeAlpha8888:
         '----------------------------
         If iSi <> 0 Then
             Call RecordError("MsgRx_DecodeStLinks", _
-                "Invalid First (" & (iSi + 1) & ") Stereo Link In Message", 1)
+                "Invalid First (" & (iSi + 1) & ") Stereo Link In Message", scERROR)
             Exit Sub
         End If
         '-------------------------
@@ -1256,11 +1256,11 @@ MsgRx_DecodeAlpha8888:
             Case 10   'Update stereo i/p links
                 lInfoReqBits1 = (lInfoReqBits1 And Not 1024)
                 FileIO.RecordSysLogItem("MsgRx_DecodeStLinks", _
-                    "Stereo Input Links data was recvd from the server", 0)
+                    "Stereo Input Links data was recvd from the server", eLogMessageType.scINFO)
             Case 20   'Update stereo O/p links
                 lInfoReqBits1 = (lInfoReqBits1 And Not 2048)
                 FileIO.RecordSysLogItem("MsgRx_DecodeStLinks", _
-                    "Stereo Output Links data was recvd from the server", 0)
+                    "Stereo Output Links data was recvd from the server", eLogMessageType.scINFO)
         End Select
         '-----------------------------------
         'If got past the crc's we know we have a good connection
@@ -1272,7 +1272,7 @@ MsgRx_DecodeStLinks8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeStLinks", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeStLinks", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -1284,7 +1284,7 @@ MsgRx_DecodeStLinks8888:
         'ALTERS: Nothing
         'CALLED BY: MsgRx_CheckRecvd
         'CALLS: none
-        Dim cCmd, cChr, cBytesLabel, cSize, cNmbr As Byte
+        Dim cCmd, cChr, cBytesLabel, cSize, cLabelChr As Byte
         ' Layout: byte 1 is skipped and byte 2 must be 82. Then come total templates, templates in
         ' this message and first template (14-bit each), the button label size and the template
         ' label size. Each template has its label, 14-bit options and a 14-bit button count. Each
@@ -1296,14 +1296,14 @@ MsgRx_DecodeStLinks8888:
         On Error GoTo MsgRx_DecodeBtnTemplates8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            Call RecordError("MsgRx_DecodeBtnTemplates", "Checksum Failure", 1)
+            Call RecordError("MsgRx_DecodeBtnTemplates", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
         lCurrBytePntr = 2
         cCmd = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
-        If cCmd <> 82 Then Exit Sub
+        If cCmd <> gcSPTEMPLATES Then Exit Sub
         '-----------------------------------------
         'Total Number of Items
         '-----------------------------------------
@@ -1342,8 +1342,8 @@ MsgRx_DecodeStLinks8888:
         '-----------------------------------------
         iEnd = iSize + iCnt
         ' Templates past index 1023 are not read. Example: first 1000 and count 40 stop at 1023.
-        If iEnd > 1024 Then
-            iEnd = 1024
+        If iEnd > gcMAXBTNTEMPLATES Then
+            iEnd = gcMAXBTNTEMPLATES
         End If
         For iLcnt = iSize To iEnd - 1
             bdata(iLcnt).sLabel = ""
@@ -1353,12 +1353,12 @@ MsgRx_DecodeStLinks8888:
             'only save the chars we can actually display
             '------------------------------------------------
             For cChr = 0 To cSize - 1
-                cNmbr = baDecodeBuffer(lCurrBytePntr)
+                cLabelChr = baDecodeBuffer(lCurrBytePntr)
                 lCurrBytePntr = lCurrBytePntr + 1
                 ' Only the first 32 template label characters and the first 8 button label
                 ' characters are kept, but all the bytes are read.
-                If cChr < 32 Then
-                    bdata(iLcnt).sLabel = bdata(iLcnt).sLabel & ChrW(cNmbr)
+                If cChr < gcBTNTEMPLATELABEL_MAXSIZE Then
+                    bdata(iLcnt).sLabel = bdata(iLcnt).sLabel & ChrW(cLabelChr)
                 End If
             Next cChr
             '------------------------------------------------
@@ -1418,10 +1418,10 @@ MsgRx_DecodeStLinks8888:
                     '------------------------------------------------
                     bdata(iLcnt).btn(iCnt).sLabel = ""
                     For cChr = 0 To cBytesLabel - 1
-                        cNmbr = baDecodeBuffer(lCurrBytePntr)
+                        cLabelChr = baDecodeBuffer(lCurrBytePntr)
                         lCurrBytePntr = lCurrBytePntr + 1
                         If cChr < 8 Then
-                            bdata(iLcnt).btn(iCnt).sLabel = bdata(iLcnt).btn(iCnt).sLabel & ChrW(cNmbr)
+                            bdata(iLcnt).btn(iCnt).sLabel = bdata(iLcnt).btn(iCnt).sLabel & ChrW(cLabelChr)
                         End If
                     Next cChr
                 End If
@@ -1434,13 +1434,13 @@ MsgRx_DecodeStLinks8888:
         'Force any button page updates and tally updates
         If sysinfo.iStatus <> 0 Then
             Call Buttons_UpdateButtonData(&H3FFF)
-            Call Buttons_UpdateButtonTally(&H3FFF, 0,
+            Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_ALL,
                 &H3FFF)
         End If
         '----------------------------------
         'make the info available to display
         FileIO.RecordSysLogItem("MsgRx_DecodeBtnTemplates", _
-            "Button Templates data was recvd from the server", 0)
+            "Button Templates data was recvd from the server", eLogMessageType.scINFO)
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
         Exit Sub
@@ -1450,7 +1450,7 @@ MsgRx_DecodeBtnTemplates8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeBtnTemplates", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeBtnTemplates", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -1474,14 +1474,14 @@ MsgRx_DecodeBtnTemplates8888:
         Dim iTempVerNmbr_1, iTempVerNmbr_2, iTempVerNmbr_3, iTempVerNmbr_4 As Integer
         Dim iCnt, iLcnt, iLCnt2, iSi, iDum, iDumLength As Integer
         Dim sDbgMsg As String 'used to record the IPC error to file 
-        Dim iTempModuleVer As Integer
+        Dim iEntryModuleType As Integer
         Dim sTempString As String
         Dim lCurrBytePntr As Long
         '-----------------------------------------
         On Error GoTo MsgRx_DecodeVerInfo8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            Call RecordError("MsgRx_DecodeVerInfo", "Checksum Failure", 1)
+            Call RecordError("MsgRx_DecodeVerInfo", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -1504,11 +1504,11 @@ MsgRx_DecodeBtnTemplates8888:
             ' With no structures the version is cleared to an empty string and &H3FFF numbers, and
             ' the pending bit is still cleared below.
             sysinfo.ver_mcu.sVerString = ""
-            sysinfo.ver_mcu.iModuleType = &H3FFF&
-            sysinfo.ver_mcu.iVerNmbr_1 = &H3FFF&
-            sysinfo.ver_mcu.iVerNmbr_2 = &H3FFF&
-            sysinfo.ver_mcu.iVerNmbr_3 = &H3FFF&
-            sysinfo.ver_mcu.iVerNmbr_4 = &H3FFF&
+            sysinfo.ver_mcu.iModuleType = gcNOTDEFINED
+            sysinfo.ver_mcu.iVerNmbr_1 = gcNOTDEFINED
+            sysinfo.ver_mcu.iVerNmbr_2 = gcNOTDEFINED
+            sysinfo.ver_mcu.iVerNmbr_3 = gcNOTDEFINED
+            sysinfo.ver_mcu.iVerNmbr_4 = gcNOTDEFINED
         Else    ' Find the version info we want from the data in this message
             '--------------------------------------------
             'This is where the serious demux begins Hang On!
@@ -1544,12 +1544,12 @@ MsgRx_DecodeBtnTemplates8888:
             'each valid item and char value.
             For iDum = iVtyp To iSi - 1
                 'get the next module type
-                iTempModuleVer = MsgRx_RxDecode14bInt(lCurrBytePntr)
+                iEntryModuleType = MsgRx_RxDecode14bInt(lCurrBytePntr)
                 lCurrBytePntr = lCurrBytePntr + 2
                 'Get version string length returned for this version info item
                 iDumLength = baDecodeBuffer(lCurrBytePntr)
                 lCurrBytePntr = lCurrBytePntr + 1
-                If iTempModuleVer = iTempModuleType Then
+                If iEntryModuleType = iTempModuleType Then
                     'if the item is for is is, grab it, not, just skip it.
                     '----------------------
                     'Now get the version string itself
@@ -1610,7 +1610,7 @@ MsgRx_DecodeBtnTemplates8888:
         'Remove the ActiveAddressable MCU status report
         lInfoReqBits1 = (lInfoReqBits1 And Not 4)
         'Record the log item
-        FileIO.RecordSysLogItem("MsgRx_DecodeVerInfo", "Version information was recvd from the server", 0)
+        FileIO.RecordSysLogItem("MsgRx_DecodeVerInfo", "Version information was recvd from the server", eLogMessageType.scINFO)
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
         Exit Sub
@@ -1620,7 +1620,7 @@ MsgRx_DecodeVerInfo8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeVerInfo", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeVerInfo", sDbgMsg, scERROR)
         End If
         '-----------------------
 
@@ -1633,7 +1633,7 @@ MsgRx_DecodeVerInfo8888:
         'ALTERS: sysinfo.ver_mcu or sysinfo.ver_serv version numbers
         'CALLED BY: MsgRx_DecodeVerInfo
         'CALLS: none
-        Dim iInsertPtr, bTempVar, iBnds, iPrev As Byte
+        Dim iInsertPtr, bDotPos, iBnds, iPrev As Byte
         ' This splits a dotted string into at most four numbers with Val, and fields not present
         ' stay &H3FFF. Type 0 is the MCU version and 100 the server version; any other type does
         ' nothing. There is no error handler here, so any error goes to the caller's handler.
@@ -1650,22 +1650,22 @@ MsgRx_DecodeVerInfo8888:
             Exit Sub
         End If
         'Clear the version array contents before processing a new version
-        iaTemp(0) = &H3FFF&
-        iaTemp(1) = &H3FFF&
-        iaTemp(2) = &H3FFF&
-        iaTemp(3) = &H3FFF&
-        bTempVar = 0
+        iaTemp(0) = gcNOTDEFINED
+        iaTemp(1) = gcNOTDEFINED
+        iaTemp(2) = gcNOTDEFINED
+        iaTemp(3) = gcNOTDEFINED
+        bDotPos = 0
         iInsertPtr = 0
         iBnds = 1
         sTempString = ""
         iDum = Len(sBuff)
-        bTempVar = InStr(sBuff, ".")
-        Do While bTempVar > 0
-            sTempString = Mid$(sBuff, iBnds, bTempVar - iBnds)
+        bDotPos = InStr(sBuff, ".")
+        Do While bDotPos > 0
+            sTempString = Mid$(sBuff, iBnds, bDotPos - iBnds)
             iaTemp(iInsertPtr) = Val(sTempString)
             iInsertPtr = iInsertPtr + 1
-            iBnds = bTempVar + 1
-            bTempVar = InStr(iBnds, sBuff, ".")
+            iBnds = bDotPos + 1
+            bDotPos = InStr(iBnds, sBuff, ".")
         Loop
         sTempString = Mid$(sBuff, iBnds, iDum - iBnds + 1)
         iaTemp(iInsertPtr) = Val(sTempString)
@@ -1691,7 +1691,7 @@ MsgRx_DecodeVerInfo8888:
         'CALLED BY: MsgRx_CheckRecvd
         'CALLS: none
         Dim ucRecSelMtyp As Byte
-        Dim cCmd, cActiveOrigSrcCat, cSrcType, cSourceOptions As Byte
+        Dim cCmd, cEntrySize, cSrcType, cSourceOptions As Byte
         ' Layout: byte 1 is skipped, command at 2, entry count at 3, and command 0 adds a 14-bit
         ' first id. Next come a type byte and a size byte. Each entry has an optional 14-bit id
         ' (commands 1 and 2), then 14-bit active source, trim, fader and pan, then a source type
@@ -1704,7 +1704,7 @@ MsgRx_DecodeVerInfo8888:
         On Error GoTo MsgRx_DecodeDevIdInf8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            Call RecordError("MsgRx_DecodeDevIdInf", "Checksum Failure", 1)
+            Call RecordError("MsgRx_DecodeDevIdInf", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -1731,8 +1731,8 @@ MsgRx_DecodeVerInfo8888:
         '--------------------------------------------
         If iMaxEntries < 1 Then
             Exit Sub
-        ElseIf iMaxEntries > 8192 Then
-            iMaxEntries = 8192
+        ElseIf iMaxEntries > gcMAXDEVICEIDS Then
+            iMaxEntries = gcMAXDEVICEIDS
         End If
         '----------------------------------
         'Get the type of id being updated
@@ -1740,7 +1740,7 @@ MsgRx_DecodeVerInfo8888:
         lCurrBytePntr = lCurrBytePntr + 1
         '----------------------------------------------
         'Get the number of bytes in the data for each id
-        cActiveOrigSrcCat = baDecodeBuffer(lCurrBytePntr)
+        cEntrySize = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
         '-------------------------------
         For iCnt = iSi To iMaxEntries - 1
@@ -1774,18 +1774,18 @@ MsgRx_DecodeVerInfo8888:
                 ' Entries for ids beyond devid are still read in full but are not stored. Active
                 ' sources of 8192 or more become &H3FFF, and fader or pan values of 1264 or more
                 ' become 1024.
-                If iActiveSrc < 8192 Then
+                If iActiveSrc < gcMAXINCHANS Then
                     devid(iAid).iActiveSrc = iActiveSrc
                 Else
-                    devid(iAid).iActiveSrc = &H3FFF
+                    devid(iAid).iActiveSrc = gcNOTDEFINED
                 End If
-                If iFader < 1264 Then
+                If iFader < gcMAXGAIN Then
                     devid(iAid).iFader = iFader
                 Else
-                    devid(iAid).iFader = 1024
+                    devid(iAid).iFader = gcUNITYGAIN
                 End If
                 'Trim is never dynamic
-                devid(iAid).iTrim = 1024
+                devid(iAid).iTrim = gcUNITYGAIN
                 If iPan < 1264 Then
                     devid(iAid).iPan = iPan
                 Else
@@ -1799,7 +1799,7 @@ MsgRx_DecodeVerInfo8888:
                     ' bit.
                     Call Panels_UpdateActiveChannel(&H3FFF, &H3FFF, iAid, 4)
                     'Its up to the panel to know if this item is relavent here.
-                    Call Buttons_UpdateButtonTally(&H3FFF, 4, iAid)
+                    Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_DEVIDSRCSEL, iAid)
                 End If
             End If
         Next iCnt
@@ -1813,7 +1813,7 @@ MsgRx_DecodeVerInfo8888:
         'Done Part of Init
         If cCmd = 0 Then
             lInfoReqBits2 = (lInfoReqBits2 And Not 256)
-            FileIO.RecordSysLogItem("MsgRx_DecodeDevIdInf", "Device ID information was recvd from the server", 0)
+            FileIO.RecordSysLogItem("MsgRx_DecodeDevIdInf", "Device ID information was recvd from the server", eLogMessageType.scINFO)
         End If
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
@@ -1824,7 +1824,7 @@ MsgRx_DecodeDevIdInf8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeDevIdInf", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeDevIdInf", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -1841,7 +1841,7 @@ MsgRx_DecodeDevIdInf8888:
         ' demo code. Then come the type, count and first output (14-bit each), and one 14-bit gain
         ' per output. Only commands with bit 0 set and type 15 are used.
         Dim cCmd As Byte, [cType] As Byte, cTest As Byte
-        Dim iCnt As Integer, iBit11 As Integer, iTestPtr As Integer
+        Dim iCnt As Integer, iBulkLoad As Integer, iTestPtr As Integer
         Dim iPntr, iNest, iNum, iVar As Integer
         Dim sDbgMsg As String 'used to record the IPC error to file 
         Dim lCurrBytePntr As Long
@@ -1849,7 +1849,7 @@ MsgRx_DecodeDevIdInf8888:
         On Error GoTo MsgRx_DecodeGain8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            Call RecordError("MsgRx_DecodeGain", "Checksum Failure", 1)
+            Call RecordError("MsgRx_DecodeGain", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------------------------------------------------
@@ -1884,7 +1884,7 @@ MsgRx_DecodeDevIdInf8888:
         '----------------------------------------------------------------------------
         'Make Sure The Channel Count Répresented Is Cool
         '----------------------------------------------------------------------------
-        If [cType] <> 15 Then
+        If [cType] <> gcGSTAGE_DSPMASTERMIXOUTPTLVL Then
             'reject non DSP mixer gains during system init
             Exit Sub
         End If
@@ -1897,9 +1897,9 @@ MsgRx_DecodeDevIdInf8888:
         ' update runs after the loop, and the pending bit is cleared. The count was already capped
         ' at iNumOuts, so with fewer than 32 outputs in the system this path never clears the bit.
         If iNum < 32 Then
-            iBit11 = 0
+            iBulkLoad = 0
         Else
-            iBit11 = 1
+            iBulkLoad = 1
         End If
         '-------------------------------------------------
         'First A starting point so, start there
@@ -1911,7 +1911,7 @@ MsgRx_DecodeDevIdInf8888:
         If iPntr >= sysinfo.iNumOuts Then
             sDbgMsg = "Invalid Starting Channel(" & Str(iPntr) & _
                 ") - SysSize(" & Str(sysinfo.iNumOuts) & ") Outputs"
-            Call RecordError("MsgRx_DecodeGain", sDbgMsg, 1)
+            Call RecordError("MsgRx_DecodeGain", sDbgMsg, scERROR)
             Exit Sub
         End If
         '----------------------------------
@@ -1927,7 +1927,7 @@ MsgRx_DecodeDevIdInf8888:
         If iTestPtr < iNum Then
             sDbgMsg = "Gain Storage Size Mismatch(" & Str(iTestPtr) & _
                 ") - SysSize(" & Str(sysinfo.iNumOuts) & ") Outputs"
-            Call RecordError("MsgRx_DecodeGain", sDbgMsg, 1)
+            Call RecordError("MsgRx_DecodeGain", sDbgMsg, scERROR)
             Exit Sub
         End If
         '----------------------------
@@ -1938,13 +1938,13 @@ MsgRx_DecodeDevIdInf8888:
             lCurrBytePntr = lCurrBytePntr + 2
             outchan(iNest).iDSPMixOutgain = iVar
             'Don't update the gain screen while in the middle of a drag, or we get a cheap ugly thing
-            If iBit11 = 0 AndAlso (iGainFaderUpdateDelay = 0) Then
+            If iBulkLoad = 0 AndAlso (iGainFaderUpdateDelay = 0) Then
                 Call Panels_UpdateGainValue(iNest)
             End If
         Next iNest
         '---------------------------
         'Message has been processed
-        If iBit11 Then
+        If iBulkLoad Then
             'Only do the CLP group update if a single item was updated not if a msg was recvd
             'Mark the group as done.
             If iGainFaderUpdateDelay = 0 Then
@@ -1952,7 +1952,7 @@ MsgRx_DecodeDevIdInf8888:
             End If
             lInfoReqBits1 = (lInfoReqBits1 And Not 32768)
             FileIO.RecordSysLogItem("MsgRx_DecodeGain", _
-                "DSP Mixer Output Gain init data was recvd from the server", 0)
+                "DSP Mixer Output Gain init data was recvd from the server", eLogMessageType.scINFO)
         End If
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
@@ -1963,7 +1963,7 @@ MsgRx_DecodeGain8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeGain", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeGain", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -1982,9 +1982,9 @@ MsgRx_DecodeGain8888:
         ' byte, a 14-bit gain and a 14-bit output, plus 2 bytes if flag &H2 is set and 1 byte if
         ' flag &H4 is set. Example: flags 6 make an entry 9 bytes.
         Dim cFu As Byte, cTest As Byte
-        Dim iCnt, iPntr, iNum, iHwID As Integer
+        Dim iCnt, iPntr, iNum, iEntryCount As Integer
         Dim cTestMsgType As Byte
-        Dim cIOop_chdr As Byte
+        Dim cEntryFlags As Byte
         Dim iGainValue As Integer
         Dim cGainSrcOptions As Byte
         Dim sDbgMsg As String 'used to record the IPC error to file 
@@ -1993,7 +1993,7 @@ MsgRx_DecodeGain8888:
         On Error GoTo MsgRx_DecodeAdvGain8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeAdvGain", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeAdvGain", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------------------------------------------------
@@ -2019,9 +2019,9 @@ MsgRx_DecodeGain8888:
             'Don't know what this is so, ugnore it and wait for the init msg
             Exit Sub
         End If
-        iHwID = baDecodeBuffer(lCurrBytePntr)
+        iEntryCount = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
-        If iHwID < 1 Then
+        If iEntryCount < 1 Then
             'Msg must lack a survivor
             Exit Sub
         End If
@@ -2029,8 +2029,8 @@ MsgRx_DecodeGain8888:
         'Process gain info remains here for incr update
         '----------------------------------------------------------------------------------------------
         iNum = outchan.Length
-        For iCnt = 0 To iHwID - 1
-            cIOop_chdr = baDecodeBuffer(lCurrBytePntr)
+        For iCnt = 0 To iEntryCount - 1
+            cEntryFlags = baDecodeBuffer(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 1
             cMtyp = baDecodeBuffer(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 1
@@ -2038,15 +2038,15 @@ MsgRx_DecodeGain8888:
             lCurrBytePntr = lCurrBytePntr + 2
             iPntr = MsgRx_RxDecode14bInt(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 2
-            If (cIOop_chdr And &H2) Then
+            If (cEntryFlags And &H2) Then
                 'Skip The Source ID
                 lCurrBytePntr = lCurrBytePntr + 2
             End If
-            If (cIOop_chdr And &H4) Then
+            If (cEntryFlags And &H4) Then
                 'Skip The Source Type
                 lCurrBytePntr = lCurrBytePntr + 1
             End If
-            If cMtyp = 15 Then  'Only care about DSP Mixer Update
+            If cMtyp = gcGSTAGE_DSPMASTERMIXOUTPTLVL Then  'Only care about DSP Mixer Update
                 ' Entries of other types or for unknown outputs are still read, so the pointer
                 ' stays aligned.
                 If iPntr < iNum Then    'make sure we know about this chan id
@@ -2066,7 +2066,7 @@ MsgRx_DecodeAdvGain8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeAdvGain", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeAdvGain", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2092,7 +2092,7 @@ MsgRx_DecodeAdvGain8888:
         '-----------------------------------------
         On Error GoTo MsgRx_ProcSysGainInitMsg8888
         '-------------------------------
-        If sysinfo.iNumOuts > 8192 Then
+        If sysinfo.iNumOuts > gcMAXOUTCHANS Then
             'We have to have less than 64 of 8192 ob/ps for this to work
             Exit Sub
         End If
@@ -2105,7 +2105,7 @@ MsgRx_DecodeAdvGain8888:
         End If
         cCmd = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
-        If cCmd <> 15 Then Exit Sub
+        If cCmd <> gcGSTAGE_DSPMASTERMIXOUTPTLVL Then Exit Sub
         '----------------------------
         'Get the Total count
         iNum = MsgRx_RxDecode14bInt(lCurrBytePntr)
@@ -2125,7 +2125,7 @@ MsgRx_DecodeAdvGain8888:
         If iPntr >= sysinfo.iNumOuts Then
             sDbgMsg = "Invalid Starting Channel(" & Str(iPntr) & _
                 ") - SysSize(" & Str(sysinfo.iNumOuts) & ") Outputs"
-            Call RecordError("MsgRx_ProcSysGainInitMsg", sDbgMsg, 1)
+            Call RecordError("MsgRx_ProcSysGainInitMsg", sDbgMsg, scERROR)
             Exit Sub
         End If
         iNum = iNum + iPntr
@@ -2150,7 +2150,7 @@ MsgRx_DecodeAdvGain8888:
         End If
         '-------------------------------------------------
         FileIO.RecordSysLogItem("MsgRx_ProcSysGainInitMsg", _
-            "DSP Mixer Output Gain init data was recvd from the server", 0)
+            "DSP Mixer Output Gain init data was recvd from the server", eLogMessageType.scINFO)
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
         Exit Sub
@@ -2160,7 +2160,7 @@ MsgRx_ProcSysGainInitMsg8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_ProcSysGainInitMsg", sDbgMsg, 1)
+            RecordError("MsgRx_ProcSysGainInitMsg", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2172,7 +2172,7 @@ MsgRx_ProcSysGainInitMsg8888:
         'ALTERS: relay value
         'CALLED BY: Ntwk_CheckRcvd()
         'CALLS: ouputs a frame if its a complete opto/relay string
-        Dim cMtyp, cCmd, cAvar As Byte
+        Dim cNewState, cCmd, cSingleItem As Byte
         ' Layout: command at 1 (30 optos, 40 relays), count at 2, then for each entry a 14-bit id
         ' and a state byte. A count of 1 refreshes the button tally for that one item. Larger
         ' counts refresh all items once, after the loop.
@@ -2184,7 +2184,7 @@ MsgRx_ProcSysGainInitMsg8888:
         On Error GoTo MsgRx_DecodeOptoRelayTally8888
         '-------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeOptoRelayTally", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeOptoRelayTally", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -2203,14 +2203,14 @@ MsgRx_ProcSysGainInitMsg8888:
             Exit Sub    'I should never get anything with no count
         End If
         If iSamount = 1 Then
-            cAvar = 1
+            cSingleItem = 1
         Else
-            cAvar = 0
+            cSingleItem = 0
         End If
         For iCnt = 0 To iSamount - 1
             iPntr = MsgRx_RxDecode14bInt(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 2
-            cMtyp = baDecodeBuffer(lCurrBytePntr)
+            cNewState = baDecodeBuffer(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 1
             '----------------------
             'Get the request info
@@ -2218,18 +2218,18 @@ MsgRx_ProcSysGainInitMsg8888:
             If cCmd = 30 Then
                 ' Ids beyond the configured list are read and skipped.
                 If iPntr < optocfg.Length Then
-                    optocfg(iPntr).cState = cMtyp
+                    optocfg(iPntr).cState = cNewState
                     'See if the status impacts button tally here.
-                    If cAvar = 1 Then
-                        Call Buttons_UpdateButtonTally(&H3FFF, 2, iPntr)
+                    If cSingleItem = 1 Then
+                        Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_OPTO, iPntr)
                     End If
                 End If
             ElseIf cCmd = 40 Then
                 If iPntr < relaycfg.Length Then
-                    relaycfg(iPntr).cState = cMtyp
+                    relaycfg(iPntr).cState = cNewState
                     'See if the status impacts button tally here.
-                    If cAvar = 1 Then
-                        Call Buttons_UpdateButtonTally(&H3FFF, 3, iPntr)
+                    If cSingleItem = 1 Then
+                        Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_RELAY, iPntr)
                     End If
                 End If
             End If
@@ -2245,12 +2245,12 @@ MsgRx_ProcSysGainInitMsg8888:
         '----------------------------------------------
         'Update regarding status of current selected source if we need to. 
         '-------------------------------------------------------------------
-        If cAvar = 0 Then
+        If cSingleItem = 0 Then
             If cCmd = 30 Then
-                Call Buttons_UpdateButtonTally(&H3FFF, 2,
+                Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_OPTO,
                     &H3FFF)
             ElseIf cCmd = 40 Then
-                Call Buttons_UpdateButtonTally(&H3FFF, 3,
+                Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_RELAY,
                     &H3FFF)
             End If
         End If
@@ -2263,7 +2263,7 @@ MsgRx_DecodeOptoRelayTally8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeOptoRelayTally", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeOptoRelayTally", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2282,14 +2282,14 @@ MsgRx_DecodeOptoRelayTally8888:
         ' output and other IO. The list length comes from the opto or relay labels, so config can
         ' only be stored once those exist.
         Dim cMtyp, cCmd As Byte
-        Dim iCnt, iPntr, iAct, iNum, iMamt As Integer
+        Dim iCnt, iPntr, iFirst, iNum, iListSize As Integer
         Dim sDbgMsg As String  'used to record the IPC error to file 
         Dim lCurrBytePntr As Long
         '-----------------------------------------
         On Error GoTo MsgRx_DecodeOptoRelayConfig8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeOptoRelayConfig", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeOptoRelayConfig", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------------------------------------------------
@@ -2304,9 +2304,9 @@ MsgRx_DecodeOptoRelayTally8888:
         cCmd = baDecodeBuffer(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 1
         If cCmd = 30 Then
-            iMamt = optocfg.Length
+            iListSize = optocfg.Length
         ElseIf cCmd = 40 Then
-            iMamt = relaycfg.Length
+            iListSize = relaycfg.Length
         Else
             Exit Sub
         End If
@@ -2315,30 +2315,30 @@ MsgRx_DecodeOptoRelayTally8888:
         '-----------------------------------------
         'AMOUNT of items
         '-----------------------------------------
-        iAct = MsgRx_RxDecode14bInt(lCurrBytePntr)
+        iFirst = MsgRx_RxDecode14bInt(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 2
         '-----------------------------------------
         'Starting Item
         '-----------------------------------------
-        If iAct >= iMamt Then   '20 Possible
-            Call RecordError("MsgRx_DecodeOptoRelayConfig", "Invalid First Item (" & iAct & ") In Messge", 1)
+        If iFirst >= iListSize Then   '20 Possible
+            Call RecordError("MsgRx_DecodeOptoRelayConfig", "Invalid First Item (" & iFirst & ") In Messge", scERROR)
             Exit Sub
         End If
         If iNum < 1 Then
-            Call RecordError("MsgRx_DecodeOptoRelayConfig", "No Data Included In The Messge", 1)
+            Call RecordError("MsgRx_DecodeOptoRelayConfig", "No Data Included In The Messge", scERROR)
             Exit Sub
-        ElseIf iNum > iMamt Then
-            Call RecordError("MsgRx_DecodeOptoRelayConfig", "Invalid Item Count(" & iNum & ") In Messge", 1)
+        ElseIf iNum > iListSize Then
+            Call RecordError("MsgRx_DecodeOptoRelayConfig", "Invalid Item Count(" & iNum & ") In Messge", scERROR)
             Exit Sub
         End If
         ' Example: with 20 items, first 16 and count 4 cover items 16 to 19. A count of 5 reaches
         ' 21, and then the whole message is rejected.
-        iNum = iAct + iNum
-        If iNum > iMamt Then
-            Call RecordError("MsgRx_DecodeOptoRelayConfig", "Invalid Item Count(" & iNum & ") In Messge", 1)
+        iNum = iFirst + iNum
+        If iNum > iListSize Then
+            Call RecordError("MsgRx_DecodeOptoRelayConfig", "Invalid Item Count(" & iNum & ") In Messge", scERROR)
             Exit Sub
         End If
-        For iCnt = iAct To iNum - 1
+        For iCnt = iFirst To iNum - 1
             rconfig.iCtlOptions = MsgRx_RxDecode14bInt(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 2
             rconfig.iAssocInpt = MsgRx_RxDecode14bInt(lCurrBytePntr)
@@ -2364,11 +2364,11 @@ MsgRx_DecodeOptoRelayTally8888:
             ' Only relay config refreshes the associations and tallies here. Opto config on its
             ' own is stored without any refresh.
             Call Panels_UpdateOptoAssoc(&H3FFF)
-            Call Buttons_UpdateButtonTally(&H3FFF, 2,
+            Call Buttons_UpdateButtonTally(&H3FFF, gcTALLY_UPDATE_OPTO,
                 &H3FFF)
-            FileIO.RecordSysLogItem("MsgRx_DecodeOptoRelayConfig", "Relay Config data was recvd from the server", 0)
+            FileIO.RecordSysLogItem("MsgRx_DecodeOptoRelayConfig", "Relay Config data was recvd from the server", eLogMessageType.scINFO)
         ElseIf cCmd = 30 Then
-            FileIO.RecordSysLogItem("MsgRx_DecodeOptoRelayConfig", "Opto Config data was recvd from the server", 0)
+            FileIO.RecordSysLogItem("MsgRx_DecodeOptoRelayConfig", "Opto Config data was recvd from the server", eLogMessageType.scINFO)
         End If
         'We got a valid message. connection must be good
         sysinfo.iTempServerConnectionStatus = 1
@@ -2379,7 +2379,7 @@ MsgRx_DecodeOptoRelayConfig8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeOptoRelayConfig", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeOptoRelayConfig", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2394,7 +2394,7 @@ MsgRx_DecodeOptoRelayConfig8888:
         'ALTERS: sdetstat[] sigrdy
         'CALLED BY: Ntwk_CheckRcvd()
         'CALLS: Its all about SDET
-        Dim cMtyp, cCmd, cDby, cTmp1 As Byte
+        Dim cMtyp, cCmd, cStatus, cTmp1 As Byte
         ' Command 11 goes to the all-status form. Command 10 carries a count at 2 and, for each
         ' entry, a 14-bit output and a status byte. One or two entries refresh those outputs at
         ' once, whatever iStatus is. More entries refresh all outputs once, and only when iStatus
@@ -2407,7 +2407,7 @@ MsgRx_DecodeOptoRelayConfig8888:
         On Error GoTo MsgRx_DecodeSilenceDetInfo8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeSilenceDetInfo", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeSilenceDetInfo", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -2442,13 +2442,13 @@ MsgRx_DecodeOptoRelayConfig8888:
         For iLcnt = 0 To iCnt - 1
             iPntr = MsgRx_RxDecode14bInt(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 2
-            cDby = baDecodeBuffer(lCurrBytePntr)
+            cStatus = baDecodeBuffer(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 1
             '-----------------------
             'Process I/O states
             '-----------------------
             If iPntr < outchan.Length Then
-                outchan(iPntr).cSilenceDetStatus = cDby
+                outchan(iPntr).cSilenceDetStatus = cStatus
                 'this is a single byte request
                 If (iCnt <= 2) Then
                     Call Panels_UpdateSignalPresentStatus(iPntr)
@@ -2472,7 +2472,7 @@ MsgRx_DecodeSilenceDetInfo8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeSilenceDetInfo", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeSilenceDetInfo", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2487,13 +2487,13 @@ MsgRx_DecodeSilenceDetInfo8888:
         'ALTERS: sdetstat[] sigrdy
         'CALLED BY: Ntwk_CheckRcvd()
         'CALLS: Its all about SDET
-        Dim cMtyp, cCmd, cDby As Byte
+        Dim cStatus, cCmd, cStoredAny As Byte
         ' This is reached only through MsgRx_DecodeSilenceDetInfo, which has already tested the
         ' checksum. Layout: count at 2, first output at 4, then one status byte per output, with
         ' no ids. bWaitingForSDStatusInf is cleared even when no output is stored, so the next
         ' poll can ask again.
         Dim iDhbr, iEndPntr, iStrPntr As Integer
-        Dim iCnt, iLcnt As Integer
+        Dim iFirst, iLcnt As Integer
         Dim sDbgMsg As String 'used to record the IPC error to file 
         Dim lCurrBytePntr As Long
         '-----------------------------------------
@@ -2511,7 +2511,7 @@ MsgRx_DecodeSilenceDetInfo8888:
         lCurrBytePntr = lCurrBytePntr + 2
         '-----------------------------------------
         'Get beginning point of the items
-        iCnt = MsgRx_RxDecode14bInt(lCurrBytePntr)
+        iFirst = MsgRx_RxDecode14bInt(lCurrBytePntr)
         lCurrBytePntr = lCurrBytePntr + 2
         '---------------------------------------------
         'Make sure There Are Some data to read
@@ -2524,7 +2524,7 @@ MsgRx_DecodeSilenceDetInfo8888:
         'to 64 chans at a time. Last 8 are per char on
         'the RD #3, DR #4
         '----------------------------------------------
-        iEndPntr = iEndPntr + iCnt
+        iEndPntr = iEndPntr + iFirst
         ' Example: first 5, count 10 and 12 outputs give an end of 15, cut to 12. Bytes for
         ' outputs 5 to 11 are stored and the rest of the message is ignored.
         If iEndPntr > outchan.Length Then
@@ -2537,17 +2537,17 @@ MsgRx_DecodeSilenceDetInfo8888:
             outchan(iLcnt).cSilenceDetStatus = &HFF
         Next iLcnt
         ' Every output was set to &HFF above, so any output this message does not cover reads &HFF
-        ' afterwards. cDby records whether at least one output was stored.
-        cDby = 0
-        For iLcnt = iCnt To iEndPntr - 1
-            cMtyp = baDecodeBuffer(lCurrBytePntr)
+        ' afterwards. cStoredAny records whether at least one output was stored.
+        cStoredAny = 0
+        For iLcnt = iFirst To iEndPntr - 1
+            cStatus = baDecodeBuffer(lCurrBytePntr)
             lCurrBytePntr = lCurrBytePntr + 1
             '-----------------------
             'Process I/O states
             '-----------------------
             If iLcnt < outchan.Length Then
-                outchan(iLcnt).cSilenceDetStatus = cMtyp
-                cDby = 1
+                outchan(iLcnt).cSilenceDetStatus = cStatus
+                cStoredAny = 1
             End If
         Next iLcnt
         '----------------------------------------------
@@ -2558,7 +2558,7 @@ MsgRx_DecodeSilenceDetInfo8888:
         '-------------------------------------------------------------------
         If sysinfo.iStatus <> 0 Then
             'update all status if we got at least 1 reported
-            If cDby = 1 Then
+            If cStoredAny = 1 Then
                 Call Panels_UpdateSignalPresentStatus(&H3FFF)
             End If
         End If
@@ -2574,7 +2574,7 @@ MsgRx_DecodeSilenceDetAllStatusInfo8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeSilenceDetAllStatusInfo", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeSilenceDetAllStatusInfo", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2598,7 +2598,7 @@ MsgRx_DecodeSilenceDetAllStatusInfo8888:
         On Error GoTo MsgRx_DecodeDemoCmnd8888
         '--------------------------------
         If MsgRx_TestCsum() = False Then
-            RecordError("MsgRx_DecodeDemoCmnd", "Checksum Failure", 1)
+            RecordError("MsgRx_DecodeDemoCmnd", "Checksum Failure", scERROR)
             Exit Sub
         End If
         '-----------------------------------------
@@ -2609,18 +2609,18 @@ MsgRx_DecodeSilenceDetAllStatusInfo8888:
                 'for ufo1 and stat information that can (and does) change
                 'on a regular basis, thus is most useful to watch.
                 Exit Sub
-            Case 200    'demo gain msg
+            Case gcDEMOMSGTYPE_STDGAIN    'demo gain msg
                 'do the decode
                 Call MsgRx_DecodeGain(True)
-            Case 250    'demo adv gain msg
+            Case gcDEMOMSGTYPE_ADVGAIN    'demo adv gain msg
                 'do the decode
                 Call MsgRx_DecodeAdvGain(True)
-            Case 300    'demo opto/relay config msg
+            Case gcDEMOMSGTYPE_OPTRELCFG    'demo opto/relay config msg
                 'do the decode
                 Call MsgRx_DecodeOptoRelayConfig(True)
             Case Else
                 'Invalid Msg Type
-                Call RecordError("MsgRx_DecodeDemoCmnd", "Unrecognized msg Type(" & iCmd & ")", 0)
+                Call RecordError("MsgRx_DecodeDemoCmnd", "Unrecognized msg Type(" & iCmd & ")", eLogMessageType.scINFO)
                 Exit Sub
         End Select
         'We got a valid message. connection must be good
@@ -2632,7 +2632,7 @@ MsgRx_DecodeDemoCmnd8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_DecodeDemoCmnd", sDbgMsg, 1)
+            RecordError("MsgRx_DecodeDemoCmnd", sDbgMsg, scERROR)
         End If
         '-----------------------
     End Sub
@@ -2673,7 +2673,7 @@ MsgRx_TestCsum8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_TestCsum", sDbgMsg, 1)
+            RecordError("MsgRx_TestCsum", sDbgMsg, scERROR)
         End If
         MsgRx_TestCsum = False
     End Function
@@ -2704,7 +2704,7 @@ MsgRx_RxDecode14bInt8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_RxDecode14bInt", sDbgMsg, 1)
+            RecordError("MsgRx_RxDecode14bInt", sDbgMsg, scERROR)
         End If
         ' An error returns &H3FFF, which is the same as the largest value two bytes can encode, so
         ' a caller cannot tell the two apart.
@@ -2734,7 +2734,7 @@ MsgRx_RxDecode14bInt8888:
         'Increment the in pointer, check for wrap condition
         lInp = lRxBufIn + 1
         'IS IN at end of buffer
-        If lInp >= 500000 Then
+        If lInp >= gcRXBUF_SIZE Then
             'ok, wrap in to beginning
             lInp = 0
         End If
@@ -2755,7 +2755,7 @@ MsgRx_RxStoreByte8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_RxStoreByte", sDbgMsg, 1)
+            RecordError("MsgRx_RxStoreByte", sDbgMsg, scERROR)
         End If
         MsgRx_RxStoreByte = False
         '-----------------------
@@ -2785,7 +2785,7 @@ MsgRx_RxStoreByte8888:
         End If
         'Increment the index, check for wrap condition
         iOfst = iOfst + 1
-        If iOfst >= 500000 Then
+        If iOfst >= gcRXBUF_SIZE Then
             'don't get false matches from old/new data so leave 0 alone
             iOfst = 0
         End If
@@ -2800,7 +2800,7 @@ MsgRx_RxReadByte8888:
         If Err.Number Then
             sDbgMsg = "Error # " & Str(Err.Number) & " was generated by " & _
                 Err.Source & vbNewLine & Err.Description
-            RecordError("MsgRx_RxReadByte", sDbgMsg, 1)
+            RecordError("MsgRx_RxReadByte", sDbgMsg, scERROR)
         End If
         MsgRx_RxReadByte = &H3FFF&
         '-----------------------
