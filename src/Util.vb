@@ -17,7 +17,7 @@ Module Util
     '
     Sub Util_ExecSICTake(ByVal iPanelIndex As Integer)
 
-        Dim k As Integer, iSource As Integer, iButtonStates As Integer
+        Dim k As Integer, iActiveOutpt As Integer, iSort As Integer
         Dim iButtons As Integer, iMaxButtons As Integer
         Dim iType As Integer
 
@@ -32,20 +32,20 @@ On Error GoTo ErrHndlr
 
         ' Only control mode 1 performs an interlocked take. Any other mode returns without sending
         ' anything.
-        If pnlinfo(iPanelIndex).iControlMode <> 1 Then Exit Sub
+        If pnlinfo(iPanelIndex).iControlMode <> gcPANEL_ASSOC_INPUT Then Exit Sub
         If pnlinfo(iPanelIndex).iInpt >= sysinfo.iNumIns Then Exit Sub
         ' The test is > rather than >=, so a preset channel equal to iNumOuts gets past here. The
         ' active and button takes still run, and only the preset command at the end is skipped.
         If pnlinfo(iPanelIndex).iPresetChan > sysinfo.iNumOuts Then Exit Sub
-        ' iSource holds the output already switched by the active take, so the button loop does
+        ' iActiveOutpt holds the output already switched by the active take, so the button loop does
         ' not send it twice. It stays 16383 when no active take was sent.
-        iSource = 16383
+        iActiveOutpt = gcNOTDEFINED
 
-        xpoint.iOptions = 1056
+        xpoint.iOptions = gcLP_SUM_OFF
         xpoint.iInpt = pnlinfo(iPanelIndex).iInpt
         xpoint.iOutpt = pnlinfo(iPanelIndex).iActiveChan
         If xpoint.iOutpt < sysinfo.iNumOuts Then
-            iSource = xpoint.iOutpt
+            iActiveOutpt = xpoint.iOutpt
             '
             ' Execute take for active output
             '
@@ -59,10 +59,10 @@ On Error GoTo ErrHndlr
         ' Stored template numbers are 1-based, so 3 selects bdata(2). Zero, negatives and values
         ' above 1024 are replaced by 16383 rather than a real template slot.
         iBtnTemplate = pnlinfo(iPanelIndex).iBtnTemplate
-        If (iBtnTemplate <= 0) Then iBtnTemplate = 16383
+        If (iBtnTemplate <= 0) Then iBtnTemplate = gcNOTDEFINED
         iBtnTemplate -= 1
-        If (iBtnTemplate >= 1024) Then iBtnTemplate = 16383
-        If (iBtnTemplate >= bdata.Length) Then iBtnTemplate = 16383
+        If (iBtnTemplate >= gcMAXBTNTEMPLATES) Then iBtnTemplate = gcNOTDEFINED
+        If (iBtnTemplate >= bdata.Length) Then iBtnTemplate = gcNOTDEFINED
 
         iMaxButtons = Buttons_CalcMaxButtons(iPanelIndex)
         iButtons = pnlinfo(iPanelIndex).Buttons.Length
@@ -77,13 +77,13 @@ On Error GoTo ErrHndlr
                     iType = bdata(iBtnTemplate).btn(k).iType
                     ' Types 800 and 810 switch the panel input onto output iItem1. Type 810 also
                     ' routes input iItem2 to the panel's own iOutpt.
-                    If (iType = 800 Or iType = 810) Then
+                    If (iType = gcBT_OUTSET Or iType = gcBT_OUTSET_LSTN) Then
                         xpoint.iOutpt = bdata(iBtnTemplate).btn(k).iItem1
                         If xpoint.iOutpt < sysinfo.iNumOuts Then
                             ' Skips the output already switched by the active take above.
-                            If xpoint.iOutpt <> iSource Then
+                            If xpoint.iOutpt <> iActiveOutpt Then
                                 MsgTx_LoadXpointCmnd(xpoint)
-                                If iType = 810 Then
+                                If iType = gcBT_OUTSET_LSTN Then
                                     xpoint.iOutpt = pnlinfo(iPanelIndex).iOutpt
                                     If xpoint.iOutpt < sysinfo.iNumOuts Then
                                         xpoint.iInpt = bdata(iBtnTemplate).btn(k).iItem2
@@ -105,7 +105,7 @@ On Error GoTo ErrHndlr
 
         ' From here the command uses the preset options value. Input and other fields are left as
         ' the loop set them.
-        xpoint.iOptions = 1060
+        xpoint.iOptions = gcLP_SUM_ON
         xpoint.iOutpt = pnlinfo(iPanelIndex).iPresetChan
         ' Recorded even when the channel is out of range and no command is sent.
         pnlinfo(iPanelIndex).iLastSICOutChanSelected = xpoint.iOutpt
@@ -122,9 +122,9 @@ On Error GoTo ErrHndlr
                 ' In exchange mode the preset channel becomes the former active channel, and the
                 ' label shows the output name looked up for it. The lookup result must be below
                 ' iNumOuts before it can index saOutptAlphas.
-                iButtonStates = iaOutptSortR(pnlinfo(iPanelIndex).iActiveChan)
-                If iButtonStates < sysinfo.iNumOuts Then
-                    pnlinfo(iPanelIndex).lblPresetChan.Text = saOutptAlphas(iButtonStates)
+                iSort = iaOutptSortR(pnlinfo(iPanelIndex).iActiveChan)
+                If iSort < sysinfo.iNumOuts Then
+                    pnlinfo(iPanelIndex).lblPresetChan.Text = saOutptAlphas(iSort)
                     pnlinfo(iPanelIndex).iPresetChan = pnlinfo(iPanelIndex).iActiveChan
                 End If
             End If
@@ -135,7 +135,7 @@ ErrHndlr:
         If Err.Number Then
             Dim sMsg As String
             sMsg = "Error # " & Str$(Err.Number) & " was generated by " & Err.Source & ControlChars.CrLf & Err.Description
-            RecordError("Util_ExecSICTake", sMsg, 1)
+            RecordError("Util_ExecSICTake", sMsg, scERROR)
         End If
     End Sub
 
@@ -255,7 +255,7 @@ ErrHndlr:
          ' table is not updated.
          If iValue > SortArray.GetLength(0) - 1 Then
             RecordError("Util_UpdateRevSortTable", _
-                        "Chan Error Creating Reverse Sort Table", 1)
+                        "Chan Error Creating Reverse Sort Table", scERROR)
             Exit Sub
          End If
          RevSortArray(iValue) = I
@@ -276,22 +276,22 @@ ErrHndlr:
       ' part equal to 16383 fails. iCount of 0 or less returns 1, and values above 4 act as 4.
       If iCount > 0 Then
          If sysinfo.ver_mcu.iVerNmbr_1 < iD1 Then Return 0
-         If sysinfo.ver_mcu.iVerNmbr_1 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_1 = gcNOTDEFINED Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_1 > iD1 Then Return 1
       End If
       If iCount > 1 Then
          If sysinfo.ver_mcu.iVerNmbr_2 < iD2 Then Return 0
-         If sysinfo.ver_mcu.iVerNmbr_2 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_2 = gcNOTDEFINED Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_2 > iD2 Then Return 1
       End If
       If iCount > 2 Then
          If sysinfo.ver_mcu.iVerNmbr_3 < iD3 Then Return 0
-         If sysinfo.ver_mcu.iVerNmbr_3 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_3 = gcNOTDEFINED Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_3 > iD3 Then Return 1
       End If
       If iCount > 3 Then
          If sysinfo.ver_mcu.iVerNmbr_4 < iD4 Then Return 0
-         If sysinfo.ver_mcu.iVerNmbr_4 = 16383 Then Return 0
+         If sysinfo.ver_mcu.iVerNmbr_4 = gcNOTDEFINED Then Return 0
          If sysinfo.ver_mcu.iVerNmbr_4 > iD4 Then Return 1
       End If
 
@@ -313,7 +313,7 @@ ErrHndlr:
       If (sysinfo.bStartupRegCheck = FALSE) Then Return 1
 
    ' OpenSubKey returns Nothing for a missing key, so .Name throws and lands in ErrCkSubKeyHndlr.
-   ' A missing default value does the same through Contains at 277. Both cases are treated as "no
+   ' A missing default value does the same through Contains. Both cases are treated as "no
    ' association".
    On Error GoTo ErrCkSubKeyHndlr
       MyKey = My.Computer.Registry.ClassesRoot.OpenSubKey(".saspcx")
@@ -349,10 +349,10 @@ ErrCkKeyValueHndlr:
          ' picked up by the bare-path branch of Util_ParseCommandLineArgs.
          My.Computer.Registry.ClassesRoot.CreateSubKey("GARRETRA SoftPanel Config File\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l"" ", Microsoft.Win32.RegistryValueKind.String)
 
-         RecordSysLogItem("frmMain_RegCheck", "Registry keys for .saspcx file extension modified for this application.", 0)
+         RecordSysLogItem("frmMain_RegCheck", "Registry keys for .saspcx file extension modified for this application.", eLogMessageType.scINFO)
          Return 1
       End If
-      RecordSysLogItem("frmMain_RegCheck", "Registry keys for .saspcx are incorrect but not updated to this application", 0)
+      RecordSysLogItem("frmMain_RegCheck", "Registry keys for .saspcx are incorrect but not updated to this application", eLogMessageType.scINFO)
       ' 1 means the association is correct or was just written. 0 means the user declined or an
       ' error occurred.
       Return 0
@@ -374,25 +374,25 @@ ErrCkSubKeyHndlr:
          '
          My.Computer.Registry.ClassesRoot.CreateSubKey(".saspcx").SetValue("", "GARRETRA SoftPanel Config File", Microsoft.Win32.RegistryValueKind.String)
          My.Computer.Registry.ClassesRoot.CreateSubKey("GARRETRA SoftPanel Config File\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l"" ", Microsoft.Win32.RegistryValueKind.String)
-         RecordSysLogItem("frmMain_RegCheck", "Registry keys created for .saspcx file extension.", 0)
+         RecordSysLogItem("frmMain_RegCheck", "Registry keys created for .saspcx file extension.", eLogMessageType.scINFO)
          Return 1
       End If
-      RecordSysLogItem("frmMain_RegCheck", "No registry keys for .saspcx exist and user declined to create them.", 0)
+      RecordSysLogItem("frmMain_RegCheck", "No registry keys for .saspcx exist and user declined to create them.", eLogMessageType.scINFO)
       Return 0
 
 ErrHndlr:
       If Err.Number Then
          Dim strMsg As String
          strMsg = "Error # " & Str$(Err.Number) & " was generated by " & Err.Source & ControlChars.CrLf & Err.Description
-         RecordError("Util_RegCheck", strMsg, 1)
+         RecordError("Util_RegCheck", strMsg, scERROR)
       End If
       Return 0
 
    End Function
 
    Public Sub Util_ParseCommandLineArgs()
-      Dim sResult_1 As String = "", sResult_2 As String = ""
-      Dim sTriggered As String
+      Dim sArgLower As String = "", sResult_2 As String = ""
+      Dim sArg As String
 
       'This method should identify if there are command line arguments that were passed in.
       'If there are command line args passed in they ought to be acted upon in this routine
@@ -405,30 +405,30 @@ On Error GoTo ErrHndlr
 
       ' Arguments are handled in order, so a later config path or /demo switch overrides an
       ' earlier one.
-      For Each sTriggered In My.Application.CommandLineArgs
+      For Each sArg In My.Application.CommandLineArgs
          ' The lowercased copy is used only for matching. The /cfg path is cut from the original
          ' text to keep its case.
-         sResult_1 = sTriggered.ToLower
+         sArgLower = sArg.ToLower
 
-         If sResult_1.StartsWith("/cfg=") Then
+         If sArgLower.StartsWith("/cfg=") Then
             '------------------------------------------------------------------------------------------------
             'The /cfg=<PATH\FILENAME.SASPCX> argument is specified with the name of the initialization file.
             'If this command is not present then the default value of MPDEFAULT.SASPCX is used instead.
             '------------------------------------------------------------------------------------------------
-            sResult_2 = sTriggered.Remove(0, 5)
+            sResult_2 = sArg.Remove(0, 5)
             ' A /cfg value without a dot is rejected and the previous config file is kept.
             If sResult_2.Contains(".") Then
                sysinfo.strPanelCfgPathFile = sResult_2
                sysinfo.strPanelCfgFile = Util_ParseFilename(sysinfo.strPanelCfgPathFile)
             Else
-               sResult_2 = "Arg: " & sTriggered & " Not Understood"
-               RecordError("frmMain_ParseCommandLineArgs", sResult_2, 1)
+               sResult_2 = "Arg: " & sArg & " Not Understood"
+               RecordError("frmMain_ParseCommandLineArgs", sResult_2, scERROR)
             End If
-         ElseIf sResult_1.StartsWith("/demo=") Then
+         ElseIf sArgLower.StartsWith("/demo=") Then
             '------------------------------------------------------------------------------------------------------------
             'The /demo=Yes argument is specified here so that we can run the software in demo only (Data OFF) mode.
             '------------------------------------------------------------------------------------------------------------
-            sResult_2 = sResult_1.Remove(0, 6)
+            sResult_2 = sArgLower.Remove(0, 6)
             ' Matching on the lowercased text accepts YES, Yes and Y. Any other value, including
             ' empty, turns demo mode off.
             If sResult_2 = "yes" Then
@@ -438,24 +438,24 @@ On Error GoTo ErrHndlr
             Else
                sysinfo.bRunInDemoMode = FALSE
             End If
-         ElseIf sResult_1.Contains("=") Then
+         ElseIf sArgLower.Contains("=") Then
             '------------------------------------------------------------------------------------------------------------
             'If an equal sign appears in the parameter then there is an invalid switch...
             '------------------------------------------------------------------------------------------------------------
-            sResult_2 = "Arg: " & sTriggered & " Not Understood"
-            RecordError("frmMain_ParseCommandLineArgs", sResult_2, 1)
-         ElseIf sResult_1.Contains(".") Then
+            sResult_2 = "Arg: " & sArg & " Not Understood"
+            RecordError("frmMain_ParseCommandLineArgs", sResult_2, scERROR)
+         ElseIf sArgLower.Contains(".") Then
             '-------------------------------------------------------------------------------------------------------
             'This allows a .saspcx file object to be associated with this software and a double-click on that
             'file will run the application with the right config file
             '-------------------------------------------------------------------------------------------------------
-            sysinfo.strPanelCfgPathFile = sTriggered
+            sysinfo.strPanelCfgPathFile = sArg
             sysinfo.strPanelCfgFile = Util_ParseFilename(sysinfo.strPanelCfgPathFile)
          Else
             'If any other parameters are passed in that we don't understand or react to, we'll report it
             'through the event log.
-            sResult_2 = "Arg: " & sTriggered & " Not Understood"
-            RecordError("frmMain_ParseCommandLineArgs", sResult_2, 1)
+            sResult_2 = "Arg: " & sArg & " Not Understood"
+            RecordError("frmMain_ParseCommandLineArgs", sResult_2, scERROR)
          End If
       Next
 
@@ -466,12 +466,11 @@ ErrHndlr:
          Dim sMsg As String
          sMsg = "Error # " & Str$(Err.Number) & " was generated by " & _
                 Err.Source & ControlChars.CrLf & Err.Description
-         RecordError("Util_ParseCommandLineArgs", sMsg, 1)
+         RecordError("Util_ParseCommandLineArgs", sMsg, scERROR)
       End If
    End Sub
 
    Public Function Util_ParseFilename(ByVal sSpecString As String) As String
-      Dim sResult As String
       Dim iIndex As Integer
       '
       ' Start at the very end of the string & investigate all characters until we find the
@@ -486,11 +485,10 @@ ErrHndlr:
       ' if the delimeter to found, start at that point and if there were any characterss
       ' before the delimiter then we'll strip them off
       '
-      sResult = sSpecString.Remove(0, iIndex + 1)
       '
       ' Return the filename 
       '
-      Return sResult
+      Return sSpecString.Remove(0, iIndex + 1)
    End Function
 
    Public Sub Util_DisplayDemoModeMsg()
@@ -523,18 +521,18 @@ ErrHndlr:
       '
 On Error GoTo ErrHndlr
       ' Values of 1264 and above map to index 0. caMINMAXGAIN_XREF must hold at least 127 entries.
-      If iUGS_GainValue >= 1264 Then Return 0
+      If iUGS_GainValue >= gcMAXGAIN Then Return gcMAXGAIN_INDEX
       ' Returns the first entry at or below the value. If none qualifies, 126 is returned. After
       ' an error the function returns the Integer default 0.
-      For I = 0 To 126
+      For I = gcMAXGAIN_INDEX To gcMINGAIN_INDEX
          If caMINMAXGAIN_XREF(I) <= iUGS_GainValue Then Return I
       Next I
-      Return 126
+      Return gcMINGAIN_INDEX
 
 ErrHndlr:
       If Err.Number Then
          strErrMsg = "Error # " & Str$(Err.Number) & " was generated by " & Err.Source & ControlChars.CrLf & Err.Description
-         RecordError("UTIL_LookupMinMaxGainIndex", strErrMsg, 1)
+         RecordError("UTIL_LookupMinMaxGainIndex", strErrMsg, scERROR)
       End If
    End Function
 
