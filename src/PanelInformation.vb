@@ -21,20 +21,20 @@ Public Class PanelInformation
     Public bDisplayPanelName As Boolean
     Public bDisplayOutputControlled As Boolean
     Public bTrackFaderPosition As Boolean
-    Public iInpt As Integer = &H3FFF
-    Public iOutpt As Integer = &H3FFF
-    Public iDevID As Integer = &H3FFF
+    Public iInpt As Integer = gcNOTDEFINED
+    Public iOutpt As Integer = gcNOTDEFINED
+    Public iDevID As Integer = gcNOTDEFINED
     Public iControlMode As Integer
-    Public iPresetChan As Integer = &H3FFF
-    Public iActiveChan As Integer = &H3FFF
-    Public iLastSICOutChanSelected As Integer = &H3FFF
-    Public iGainFaderMax As Integer = 1264
+    Public iPresetChan As Integer = gcNOTDEFINED
+    Public iActiveChan As Integer = gcNOTDEFINED
+    Public iLastSICOutChanSelected As Integer = gcNOTDEFINED
+    Public iGainFaderMax As Integer = gcMAXGAIN
     Public iGainFaderMin As Integer
     Public iLocX As Integer
     Public iLocY As Integer
     Public iCtlXposOffset As Integer
-    Public AssocBusOutpts() As Integer = {&H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, _
-                                          &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF, &H3FFF}
+    Public AssocBusOutpts() As Integer = {gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, _
+                                          gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED}
 
     ' The panel's controls
     Public pnlPanel As System.Windows.Forms.Panel
@@ -62,34 +62,34 @@ Public Class PanelInformation
         ' Runs for every panel in a loop whose errors stop at a MsgBox, so nothing may escape
         Try
             ' Which table each label comes from, by panel type and control mode
-            If iPanelType = 50 Then
-                iCtlTable = 40
-                iChanTable = 30
-            ElseIf iPanelType = 10 Or iControlMode = 0 Then
-                iCtlTable = 20
-                iChanTable = 10
-            ElseIf iControlMode = 1 Then
-                iCtlTable = 10
-                iChanTable = 20
+            If iPanelType = gcPNLTYPE_STDOPTRELASSOC Then
+                iCtlTable = gcALPHAS_RELAY
+                iChanTable = gcALPHAS_OPTO
+            ElseIf iPanelType = gcPNLTYPE_STDXYALPHASEL Or iControlMode = gcPANEL_ASSOC_OUTPUT Then
+                iCtlTable = gcALPHAS_OUTPT
+                iChanTable = gcALPHAS_INPT
+            ElseIf iControlMode = gcPANEL_ASSOC_INPUT Then
+                iCtlTable = gcALPHAS_INPT
+                iChanTable = gcALPHAS_OUTPT
             Else
                 iCtlTable = 0
-                iChanTable = 10
+                iChanTable = gcALPHAS_INPT
             End If
 
             If iCtlTable = 0 Then
-                If iDevID >= 0 And iDevID < &H2000 Then
+                If iDevID >= 0 And iDevID < gcMAXDEVICEIDS Then
                     SetLabelText(lblCurrentCtlChan, "ID[" & String.Format("{0:D4}", iDevID) & "]")
                 Else
                     SetLabelText(lblCurrentCtlChan, "  None  ")
                 End If
             ElseIf iType = iCtlTable Then
-                SetLabelText(lblCurrentCtlChan, LookupAlpha(iType, IIf(iCtlTable = 10, iInpt, iOutpt), False))
+                SetLabelText(lblCurrentCtlChan, LookupAlpha(iType, IIf(iCtlTable = gcALPHAS_INPT, iInpt, iOutpt), False))
             End If
 
             If iType = iChanTable Then
                 SetLabelText(lblPresetChan, LookupAlpha(iType, iPresetChan, False))
                 ' Output mode shows the even member of a stereo-linked input pair, as Panels.vb does
-                SetLabelText(lblActiveChan, LookupAlpha(iType, iActiveChan, iControlMode = 0 And iChanTable = 10))
+                SetLabelText(lblActiveChan, LookupAlpha(iType, iActiveChan, iControlMode = gcPANEL_ASSOC_OUTPUT And iChanTable = gcALPHAS_INPT))
             End If
 
             If pnlPanel IsNot Nothing Then
@@ -97,7 +97,7 @@ Public Class PanelInformation
                 If ctl IsNot Nothing Then ctl.Text = sPanelName
             End If
         Catch ex As Exception
-            RecordError("PanelInformation.UpdateLabels", ex.Message, 0)
+            RecordError("PanelInformation.UpdateLabels", ex.Message, eLogMessageType.scINFO)
         End Try
     End Sub
 
@@ -112,7 +112,7 @@ Public Class PanelInformation
             If lblSignalPresent Is Nothing Then Exit Sub
 
             ' Opto/relay panels hold a relay in iOutpt and show no signal status
-            If iDisplaySignalPresent = gcPANEL_SIGNALPRESENT_NO Or iPanelType = 50 Then
+            If iDisplaySignalPresent = gcPANEL_SIGNALPRESENT_NO Or iPanelType = gcPNLTYPE_STDOPTRELASSOC Then
                 lblSignalPresent.Visible = False
                 Exit Sub
             End If
@@ -142,7 +142,7 @@ Public Class PanelInformation
             End Select
             lblSignalPresent.Visible = True
         Catch ex As Exception
-            RecordError("PanelInformation.UpdateSignalPresentlabels", ex.Message, 0)
+            RecordError("PanelInformation.UpdateSignalPresentlabels", ex.Message, eLogMessageType.scINFO)
         End Try
     End Sub
 
@@ -158,15 +158,15 @@ Public Class PanelInformation
         Dim iSort As Integer
 
         Select Case iTable
-            Case 10
+            Case gcALPHAS_INPT
                 saAlphas = saInptAlphas
                 iaSortR = iaInptSortR
                 iNumChans = sysinfo.iNumIns
-            Case 20
+            Case gcALPHAS_OUTPT
                 saAlphas = saOutptAlphas
                 iaSortR = iaOutptSortR
                 iNumChans = sysinfo.iNumOuts
-            Case 30
+            Case gcALPHAS_OPTO
                 saAlphas = saOptoAlphas
                 iaSortR = iaOptoSortR
                 iNumChans = sysinfo.iNumOptos
@@ -181,7 +181,7 @@ Public Class PanelInformation
         'Super Low Channel (0x3FFF)
         If iChan < 0 Or iChan > iNumChans Then iChan = iNumChans
         ' Relays have no Off/None entry
-        If iTable = 40 And iChan >= iNumChans Then Return "  None  "
+        If iTable = gcALPHAS_RELAY And iChan >= iNumChans Then Return "  None  "
 
         If bSlinkPair And iChan < iNumChans And inchan IsNot Nothing Then
             If iChan < inchan.Length Then

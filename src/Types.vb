@@ -35,7 +35,6 @@ Public Structure UserGroupData
         Dim i As Integer
         Dim j As Integer
         Dim m As Integer
-        Dim k As Integer
         Dim ct As Integer
         Dim iTemp As Integer
 
@@ -46,10 +45,9 @@ Public Structure UserGroupData
                 ct = group(i).iInListCount
 
                 'check integrity of data by making sure we have names for the same number of slots
-                k = saIdlistAlphas.Length
                 ' Exit For leaves the group loop, so a count mismatch also skips the remaining
                 ' kinds and every later group.
-                If ct <> k Then
+                If ct <> saIdlistAlphas.Length Then
                     Exit For
                 End If
 
@@ -74,15 +72,14 @@ Public Structure UserGroupData
                 Dim str As String
                 str = "Error Sorting Input Display Lists" & vbCrLf & vbCrLf
                 str &= "Error: '" & ex.ToString & "'"
-                RecordError("groups.SortDlists", str, 1)
+                RecordError("groups.SortDlists", str, scERROR)
             End Try
 
             Try
                 ct = group(i).iOutListCount
 
                 'check integrity of data by making sure we have names for the same number of slots
-                k = saOdlistAlphas.Length
-                If ct <> k Then
+                If ct <> saOdlistAlphas.Length Then
                     Exit For
                 End If
 
@@ -105,15 +102,14 @@ Public Structure UserGroupData
                 Dim str As String
                 str = "Error Sorting Output Display Lists" & vbCrLf & vbCrLf
                 str &= "Error: '" & ex.ToString & "'"
-                RecordError("groups.SortDlists", str, 1)
+                RecordError("groups.SortDlists", str, scERROR)
             End Try
 
             Try
                 ct = group(i).iOptoListCount
 
                 'check integrity of data by making sure we have names for the same number of slots
-                k = saOPdlistAlphas.Length
-                If ct <> k Then
+                If ct <> saOPdlistAlphas.Length Then
                     Exit For
                 End If
 
@@ -136,15 +132,14 @@ Public Structure UserGroupData
                 Dim str As String
                 str = "Error Sorting Opto Display Lists" & vbCrLf & vbCrLf
                 str &= "Error: '" & ex.ToString & "'"
-                RecordError("groups.SortDlists", str, 1)
+                RecordError("groups.SortDlists", str, scERROR)
             End Try
 
             Try
                 ct = group(i).iRelayListCount
 
                 'check integrity of data by making sure we have names for the same number of slots
-                k = saRdlistAlphas.Length
-                If ct <> k Then
+                If ct <> saRdlistAlphas.Length Then
                     Exit For
                 End If
 
@@ -167,7 +162,7 @@ Public Structure UserGroupData
                 Dim str As String
                 str = "Error Sorting Relay Display Lists" & vbCrLf & vbCrLf
                 str &= "Error: '" & ex.ToString & "'"
-                RecordError("groups.SortDlists", str, 1)
+                RecordError("groups.SortDlists", str, scERROR)
             End Try
 
         Next i
@@ -197,14 +192,14 @@ Public Structure XpointMap
     ''' slots, so 16 outputs give out(0 To 16).
     ''' </summary>
     Public Sub Init(ByVal iInCount As Integer, ByVal iOutCount As Integer)
-        If iInCount > 8192 Then
-            iInptCount = 8192
+        If iInCount > gcMAXINCHANS Then
+            iInptCount = gcMAXINCHANS
         Else
             iInptCount = iInCount
         End If
 
-        If iOutCount > 8192 Then
-            iOutptCount = 8192
+        If iOutCount > gcMAXOUTCHANS Then
+            iOutptCount = gcMAXOUTCHANS
         Else
             iOutptCount = iOutCount
         End If
@@ -222,14 +217,14 @@ Public Structure XpointMap
 
     Public Sub Resize(ByVal iInCount As Integer, ByVal iOutCount As Integer)
 
-        If iInCount > 8192 Then
-            iInptCount = 8192
+        If iInCount > gcMAXINCHANS Then
+            iInptCount = gcMAXINCHANS
         Else
             iInptCount = iInCount
         End If
 
-        If iOutCount > 8192 Then
-            iOutptCount = 8192
+        If iOutCount > gcMAXOUTCHANS Then
+            iOutptCount = gcMAXOUTCHANS
         Else
             iOutptCount = iOutCount
         End If
