@@ -14,11 +14,10 @@ Partial Public Class frmMain
         Dim iOutpt As Integer
         Dim iPanelCount As Integer
         Dim iChanOrig As Integer
-        Dim mbOldBtn As Object
+        Dim oMouseBtn As Object
         Dim NewTie As XpointInformation
         Dim iPnlIndex As Integer
         Dim iDeviceID As Integer
-        Dim alert As String
         Dim strMessage As String
         Dim NewConfig As IOConfigurationInfo
 
@@ -28,7 +27,7 @@ Partial Public Class frmMain
         ' cast fails and the jump to TakeExit ends the handler without sending a take. Only mouse
         ' clicks get past this point.
         On Error GoTo TakeExit
-        mbOldBtn = CType(e, System.Windows.Forms.MouseEventArgs).Button
+        oMouseBtn = CType(e, System.Windows.Forms.MouseEventArgs).Button
 On Error GoTo ErrHandler
 
 
@@ -42,21 +41,21 @@ On Error GoTo ErrHandler
         iPanelCount = pnlinfo.Length
         ' A count of 28 or more panels, or a Tag index past the end of pnlinfo, is logged and
         ' ignored.
-        If iPanelCount >= 28 Then
-            RecordError("btnTake_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", 1)
+        If iPanelCount >= gcMAXPANELS Then
+            RecordError("btnTake_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         ' Each panel's button carries that panel's index in its Tag.
         iPnlIndex = CType(CType(sender, System.Windows.Forms.Button).Tag, Integer)
         If iPnlIndex >= iPanelCount Then
-            RecordError("btnTake_Click", "Invalid Panel Index Value(" & iPnlIndex & "/" & iPanelCount & ")", 1)
+            RecordError("btnTake_Click", "Invalid Panel Index Value(" & iPnlIndex & "/" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         ' Panel type 50 does not route. It sends an opto/relay association for the relay numbered
         ' by iOutpt and stops.
-        If pnlinfo(iPnlIndex).iPanelType = 50 Then
+        If pnlinfo(iPnlIndex).iPanelType = gcPNLTYPE_STDOPTRELASSOC Then
             NewConfig.iAssocOutpt = pnlinfo(iPnlIndex).iOutpt
             If NewConfig.iAssocOutpt >= sysinfo.iNumRelays Then Exit Sub
 
@@ -66,7 +65,7 @@ On Error GoTo ErrHandler
                 NewConfig.iAssocIO = pnlinfo(iPnlIndex).iPresetChan
                 NewConfig.iCtlOptions = 2   'Enable optoport
             Else
-                NewConfig.iAssocIO = 16383
+                NewConfig.iAssocIO = gcNOTDEFINED
                 NewConfig.iCtlOptions = 1
             End If
 
@@ -76,11 +75,11 @@ On Error GoTo ErrHandler
 
         ' Mode 1 hands off to Util_ExecSICTake, mode 0 sends a crosspoint, and mode 2 selects a
         ' source on device iDevID. Any other mode does nothing.
-        If pnlinfo(iPnlIndex).iControlMode = 1 Then
+        If pnlinfo(iPnlIndex).iControlMode = gcPANEL_ASSOC_INPUT Then
             Call Util_ExecSICTake(iPnlIndex)
             Exit Sub
 
-        ElseIf pnlinfo(iPnlIndex).iControlMode = 0 Then
+        ElseIf pnlinfo(iPnlIndex).iControlMode = gcPANEL_ASSOC_OUTPUT Then
             'Get intended settings/targets
             NewTie.iInpt = pnlinfo(iPnlIndex).iPresetChan
             NewTie.iOutpt = pnlinfo(iPnlIndex).iOutpt
@@ -103,9 +102,9 @@ On Error GoTo ErrHandler
             If NewTie.iInpt < sysinfo.iNumIns Then
                 ' Bit 4 is added only when the preset input is in range. Otherwise 1024 is sent
                 ' alone.
-                NewTie.iOptions = 1024 Or 4
+                NewTie.iOptions = gcLP_TAKE_ON
             Else
-                NewTie.iOptions = 1024
+                NewTie.iOptions = gcLP_TAKE_OFF
             End If
 
             Call MsgTx_LoadXpointCmnd(NewTie)
@@ -116,17 +115,16 @@ On Error GoTo ErrHandler
                 pnlinfo(iPnlIndex).btnGainSetToZero.PerformClick()
             End If
 
-        ElseIf pnlinfo(iPnlIndex).iControlMode = 2 Then
+        ElseIf pnlinfo(iPnlIndex).iControlMode = gcPANEL_ASSOC_DEVID Then
             iChanOrig = pnlinfo(iPnlIndex).iPresetChan
             iDeviceID = pnlinfo(iPnlIndex).iDevID
             ' A double punch is refused before anything is sent and before the preset exchange, so
             ' the panel keeps its current preset.
             If AssocBusChanSel.CheckDoublePunch(iPnlIndex, iChanOrig) Then
                 iPresetInpt = iaInptSortR(iChanOrig)
-                alert = "The selected source (" & saInptAlphas(iPresetInpt) & ") is already on a bus that this panel has been associated with. This selection will not be executed."
-                MsgBox(alert, MsgBoxStyle.Exclamation)
+                MsgBox("The selected source (" & saInptAlphas(iPresetInpt) & ") is already on a bus that this panel has been associated with. This selection will not be executed.", MsgBoxStyle.Exclamation)
                 strMessage = "Doublepunch Error Pnl(" & iPnlIndex & ") Source(" & saInptAlphas(iPresetInpt) & ")"
-                Call RecordError("btnTake_Click", strMessage, 0)
+                Call RecordError("btnTake_Click", strMessage, eLogMessageType.scINFO)
                 Exit Sub
             End If
 
@@ -141,14 +139,14 @@ On Error GoTo ErrHandler
             End If
 
             ' Nothing is sent unless the source is below iNumIns and the device ID is below 8192.
-            If iChanOrig < sysinfo.iNumIns And iDeviceID < 8192 Then
+            If iChanOrig < sysinfo.iNumIns And iDeviceID < gcMAXDEVICEIDS Then
                 MsgTx_LoadDevIDSrcSelCmnd(iDeviceID, iChanOrig)
                 ' When either version check returns 1, the command has already been sent but devid
                 ' and the tally are left as they were.
                 If UTIL_CheckVersionOk(3, 2, 2, 2, 0) = 1 Then Exit Sub
                 If UTIL_CheckVersionOk(2, 6, 40, 0, 0) = 1 Then Exit Sub
                 devid(iDeviceID).iActiveSrc = iChanOrig
-                Call Buttons_UpdateButtonTally(iPnlIndex, 4, iDeviceID)
+                Call Buttons_UpdateButtonTally(iPnlIndex, gcTALLY_UPDATE_DEVIDSRCSEL, iDeviceID)
             End If
         Else
             Exit Sub
@@ -160,7 +158,7 @@ TakeExit:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("btnTake_Click", strMessage, 1)
+            Call RecordError("btnTake_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -180,21 +178,21 @@ ErrHandler:
 
         'Check number of defined panels before using
         iPanelCount = pnlinfo.Length
-        If iPanelCount >= 28 Then
-            Call RecordError("btnRelayTest_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", 1)
+        If iPanelCount >= gcMAXPANELS Then
+            Call RecordError("btnRelayTest_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         iPanelIndex = CType(CType(sender, System.Windows.Forms.Button).Tag, Integer)
         If iPanelIndex >= iPanelCount Then
-            Call RecordError("btnRelayTest_Click", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", 1)
+            Call RecordError("btnRelayTest_Click", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         iRelayNum = pnlinfo(iPanelIndex).iOutpt
         ' Both limits must hold, so a relay number of 8192 or more is dropped even if iNumRelays
         ' is larger.
-        If iRelayNum >= 8192 Then Exit Sub
+        If iRelayNum >= gcMAXRELAYS Then Exit Sub
         If iRelayNum >= sysinfo.iNumRelays Then Exit Sub
 
         switch = New XpointInformation
@@ -203,9 +201,9 @@ ErrHandler:
         ' The relay test toggles. A relay in state 1 gets option 64 and any other state gets 68;
         ' both are sent with input 0 and the relay number as output.
         If relaycfg(iRelayNum).cState = 1 Then
-            switch.iOptions = 64
+            switch.iOptions = gcLP_RELAY_OFF
         Else
-            switch.iOptions = 68
+            switch.iOptions = gcLP_RELAY_ON
         End If
         Call MsgTx_LoadXpointCmnd(switch)
 
@@ -213,7 +211,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("btnRelayTest_Click", strMessage, 1)
+            Call RecordError("btnRelayTest_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -233,30 +231,30 @@ ErrHandler:
 
         'Check number of defined panels before using
         iPanelCount = pnlinfo.Length
-        If iPanelCount >= 28 Then
-            Call RecordError("btnOptoTest_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", 1)
+        If iPanelCount >= gcMAXPANELS Then
+            Call RecordError("btnOptoTest_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         iPanelIndex = CType(CType(sender, System.Windows.Forms.Button).Tag, Integer)
         If iPanelIndex >= iPanelCount Then
-            Call RecordError("btnOptoTest_Click", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", 1)
+            Call RecordError("btnOptoTest_Click", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         ' The opto number comes from iActiveChan, not iOutpt, and goes in the input field with
         ' output 0. State 1 gets option 96 and any other state gets 100.
         iOptoNum = pnlinfo(iPanelIndex).iActiveChan
-        If iOptoNum >= 8192 Then Exit Sub
+        If iOptoNum >= gcMAXOPTOS Then Exit Sub
         If iOptoNum >= sysinfo.iNumOptos Then Exit Sub
 
         switch = New XpointInformation
         switch.iInpt = iOptoNum
         switch.iOutpt = 0
         If optocfg(iOptoNum).cState = 1 Then
-            switch.iOptions = 96
+            switch.iOptions = gcLP_OPTO_OFF
         Else
-            switch.iOptions = 100
+            switch.iOptions = gcLP_OPTO_ON
         End If
         Call MsgTx_LoadXpointCmnd(switch)
 
@@ -264,7 +262,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("btnOptoTest_Click", strMessage, 1)
+            Call RecordError("btnOptoTest_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -279,7 +277,6 @@ ErrHandler:
         Dim iChan2 As Integer
         Dim iGainVal As Integer
         Dim iSlink As Byte
-        Dim iCurFocusChan As Integer
         Dim iSlinkChan As Integer
         Dim fGainVal As Single
         Dim strGainVal As String
@@ -293,14 +290,14 @@ ErrHandler:
 
         'Check number of defined panels before using
         iPanelCount = pnlinfo.Length
-        If iPanelCount >= 28 Then
-            Call RecordError("tbGainFader_Scroll", "Invalid Number Of Panels Defined(" & iPanelCount & ")", 1)
+        If iPanelCount >= gcMAXPANELS Then
+            Call RecordError("tbGainFader_Scroll", "Invalid Number Of Panels Defined(" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         iPanelIndex = CInt(CType(sender, System.Windows.Forms.TrackBar).Tag)
         If iPanelIndex >= iPanelCount Then
-            Call RecordError("tbGainFader_Scroll", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", 1)
+            Call RecordError("tbGainFader_Scroll", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
@@ -311,22 +308,22 @@ ErrHandler:
         NewGain.cOptionBits = 2
         NewGain.cGainStage = 15
         NewGain.iChan1 = iChan1
-        NewGain.iChan2 = 16383
+        NewGain.iChan2 = gcNOTDEFINED
         ' The raw trackbar value is sent as the gain; the dB conversion for the label is below.
         NewGain.iGain = pnlinfo(iPanelIndex).tbGainFader.Value
-        NewGain.cRate = 1
+        NewGain.cRate = gcGAIN_DFLTFADERATE
 
         Call MsgTx_LoadGainCmnd(NewGain)
 
         ' With cSlink 1 the same gain always goes to the mate channel. With cSlink 2 it goes there
         ' only when a stereo source feeds the output. The mate is iChan1 Xor 1, so 6 pairs with 7
         ' and 7 with 6.
-        If outchan(iChan1).cSlink = 1 Then
+        If outchan(iChan1).cSlink = gcSLINK_STEREO Then
             NewGain.iChan1 = iChan1 Xor 1
             Call MsgTx_LoadGainCmnd(NewGain)
             iSlink = 1
             iSlinkChan = NewGain.iChan1
-        ElseIf outchan(iChan1).cSlink = 2 Then
+        ElseIf outchan(iChan1).cSlink = gcSLINK_SELDPNDNT Then
             If CheckForStereoSources(iChan1) = 1 Then
                 NewGain.iChan1 = iChan1 Xor 1
                 Call MsgTx_LoadGainCmnd(NewGain)
@@ -340,7 +337,7 @@ ErrHandler:
         iGainFaderUpdateDelay = 10
         ' Fader value 1024 is 0 dB and each step is 0.1 dB. For example, 1054 shows "+3db", 994
         ' shows "-3db", 1024 shows "0db", and 24 or below shows "Off".
-        fGainVal = (pnlinfo(iPanelIndex).tbGainFader.Value - 1024) / 10
+        fGainVal = (pnlinfo(iPanelIndex).tbGainFader.Value - gcUNITYGAIN) / 10
         If fGainVal < -99.9 Then
             strTemp = "Off"
         ElseIf fGainVal > 0 Then
@@ -351,7 +348,7 @@ ErrHandler:
         strGainVal = strTemp
         pnlinfo(iPanelIndex).lblGain.Text = strGainVal
         iPanelCount = pnlinfo.Length
-        If iPanelCount > 28 Then iPanelCount = 28
+        If iPanelCount > gcMAXPANELS Then iPanelCount = gcMAXPANELS
         If iPanelCount <= 0 Then Exit Sub
 
         ' Setting Value in code raises ValueChanged, not Scroll, so updating the other faders here
@@ -363,17 +360,17 @@ ErrHandler:
                     'See if this panel needs to updated
                     If pnlinfo(iPnlLoopIndex).iOutpt = iChan1 OrElse _
                         (iSlink = 1 AndAlso pnlinfo(iPnlLoopIndex).iOutpt = iSlinkChan) Then
-                        iCurFocusChan = pnlinfo(iPanelIndex).tbGainFader.Value
+                        iGainVal = pnlinfo(iPanelIndex).tbGainFader.Value
                         ' A gain outside this panel's fader range is clamped to the nearest end
                         ' and the label turns red. The label text still shows the real gain.
-                        If iCurFocusChan > pnlinfo(iPnlLoopIndex).tbGainFader.Maximum Then
+                        If iGainVal > pnlinfo(iPnlLoopIndex).tbGainFader.Maximum Then
                             pnlinfo(iPnlLoopIndex).tbGainFader.Value = pnlinfo(iPnlLoopIndex).tbGainFader.Maximum
                             pnlinfo(iPnlLoopIndex).lblGain.ForeColor = System.Drawing.Color.Red
-                        ElseIf iCurFocusChan < pnlinfo(iPnlLoopIndex).tbGainFader.Minimum Then
+                        ElseIf iGainVal < pnlinfo(iPnlLoopIndex).tbGainFader.Minimum Then
                             pnlinfo(iPnlLoopIndex).tbGainFader.Value = pnlinfo(iPnlLoopIndex).tbGainFader.Minimum
                             pnlinfo(iPnlLoopIndex).lblGain.ForeColor = System.Drawing.Color.Red
                         Else
-                            pnlinfo(iPnlLoopIndex).tbGainFader.Value = iCurFocusChan
+                            pnlinfo(iPnlLoopIndex).tbGainFader.Value = iGainVal
                             ' The form's own lblGain colour serves as the normal colour, undoing
                             ' an earlier red.
                             pnlinfo(iPnlLoopIndex).lblGain.ForeColor = lblGain.ForeColor
@@ -388,7 +385,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("tbGainFader_Scroll", strMessage, 1)
+            Call RecordError("tbGainFader_Scroll", strMessage, scERROR)
         End If
     End Sub
 
@@ -415,14 +412,14 @@ ErrHandler:
 
         'Check number of defined panels before using
         iPanelCount = pnlinfo.Length
-        If iPanelCount >= 28 Then
-            Call RecordError("btnGainSetToZero_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", 1)
+        If iPanelCount >= gcMAXPANELS Then
+            Call RecordError("btnGainSetToZero_Click", "Invalid Number Of Panels Defined(" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
         iPanelIndex = CType(CType(sender, System.Windows.Forms.Button).Tag, Integer)
         If iPanelIndex >= iPanelCount Then
-            Call RecordError("btnGainSetToZero_Click", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", 1)
+            Call RecordError("btnGainSetToZero_Click", "Invalid Panel Index Value(" & iPanelIndex & "/" & iPanelCount & ")", scERROR)
             Exit Sub
         End If
 
@@ -433,20 +430,20 @@ ErrHandler:
         NewGain.cOptionBits = 2
         NewGain.cGainStage = 15
         NewGain.iChan1 = iChan1
-        NewGain.iChan2 = 16383
-        NewGain.iGain = 1024
-        NewGain.cRate = 1
+        NewGain.iChan2 = gcNOTDEFINED
+        NewGain.iGain = gcUNITYGAIN
+        NewGain.cRate = gcGAIN_DFLTFADERATE
 
         Call MsgTx_LoadGainCmnd(NewGain)
 
         ' This uses the same linking rule as the fader: the mate (iChan1 Xor 1) is reset too when
         ' cSlink is 1, or when it is 2 and a stereo source feeds the output.
-        If outchan(iChan1).cSlink = 1 Then
+        If outchan(iChan1).cSlink = gcSLINK_STEREO Then
             NewGain.iChan1 = iChan1 Xor 1
             Call MsgTx_LoadGainCmnd(NewGain)
             iSlink = 1
             iSlinkChan = NewGain.iChan1
-        ElseIf outchan(iChan1).cSlink = 2 Then
+        ElseIf outchan(iChan1).cSlink = gcSLINK_SELDPNDNT Then
             If CheckForStereoSources(iChan1) = 1 Then
                 NewGain.iChan1 = iChan1 Xor 1
                 Call MsgTx_LoadGainCmnd(NewGain)
@@ -458,9 +455,9 @@ ErrHandler:
         End If
 
         ' The fader is moved only after the gain commands are sent. At 1024 the label reads "0db".
-        pnlinfo(iPanelIndex).tbGainFader.Value = 1024
+        pnlinfo(iPanelIndex).tbGainFader.Value = gcUNITYGAIN
         iGainFaderUpdateDelay = 10
-        fGainVal = (pnlinfo(iPanelIndex).tbGainFader.Value - 1024) / 10
+        fGainVal = (pnlinfo(iPanelIndex).tbGainFader.Value - gcUNITYGAIN) / 10
         If fGainVal < -99.9 Then
             strTemp = "Off"
         ElseIf fGainVal > 0 Then
@@ -472,7 +469,7 @@ ErrHandler:
         pnlinfo(iPanelIndex).lblGain.Text = strGainVal
 
         iPanelCount = pnlinfo.Length
-        If iPanelCount > 28 Then iPanelCount = 28
+        If iPanelCount > gcMAXPANELS Then iPanelCount = gcMAXPANELS
         If iPanelCount <= 0 Then Exit Sub
 
         For iPnlLoopIndex = 0 To iPanelCount - 1
@@ -493,7 +490,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("btnGainSetToZero_Click", strMessage, 1)
+            Call RecordError("btnGainSetToZero_Click", strMessage, scERROR)
         End If
     End Sub
 #End Region
@@ -517,7 +514,7 @@ ErrHandler:
             iSrc = xmap.out(iOutpt).chan(iSrcIndex)
             ' Sources at or beyond iNumIns are skipped rather than looked up in inchan.
             If iSrc < sysinfo.iNumIns Then
-                If inchan(iSrc).cSlink = 1 Then Return 1
+                If inchan(iSrc).cSlink = gcSLINK_STEREO Then Return 1
             End If
         Next iSrcIndex
 
@@ -526,7 +523,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("CheckForStereoSources", strMessage, 1)
+            Call RecordError("CheckForStereoSources", strMessage, scERROR)
         End If
     End Function
 #End Region
@@ -544,7 +541,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("SetupOptionsToolStripMenuItem_Click", strMessage, 1)
+            Call RecordError("SetupOptionsToolStripMenuItem_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -552,7 +549,6 @@ ErrHandler:
         Dim myControl As System.Windows.Forms.Control
         Dim iPnlIterator As Integer
         Dim iPanelCount As Integer
-        Dim tmpPanel As System.Windows.Forms.Panel
         Dim strMessage As String
         Dim moveColor As System.Drawing.Color
         moveColor = System.Drawing.Color.Goldenrod
@@ -562,23 +558,22 @@ ErrHandler:
         If AllowPanelMoveToolStripMenuItem.Checked = False Then
             AllowPanelMoveToolStripMenuItem.Checked = True
             moveColor = System.Drawing.Color.Goldenrod
-            Call RecordSysLogItem("AllowPanelMoveToolStripMenuItem_Click", "Enable Panel Move option was selected", 0)
+            Call RecordSysLogItem("AllowPanelMoveToolStripMenuItem_Click", "Enable Panel Move option was selected", eLogMessageType.scINFO)
         Else
             AllowPanelMoveToolStripMenuItem.Checked = False
             moveColor = System.Drawing.Color.SteelBlue
-            Call RecordSysLogItem("AllowPanelMoveToolStripMenuItem_Click", "Disnable Panel Move option was selected", 0)
+            Call RecordSysLogItem("AllowPanelMoveToolStripMenuItem_Click", "Disnable Panel Move option was selected", eLogMessageType.scINFO)
         End If
 
         iPanelCount = pnlinfo.Length
         ' A count of exactly 28 is still processed here. Above 28, only the menu check and the log
         ' change.
-        If iPanelCount > 28 Then Exit Sub
+        If iPanelCount > gcMAXPANELS Then Exit Sub
 
         For iPnlIterator = 0 To iPanelCount - 1
-            tmpPanel = pnlinfo(iPnlIterator).pnlPanel
             ' Only direct children of each panel are searched, and only a Label named "lblMove" is
             ' recoloured: goldenrod while moving is allowed, steel blue otherwise.
-            For Each myControl In tmpPanel.Controls
+            For Each myControl In pnlinfo(iPnlIterator).pnlPanel.Controls
                 If TypeOf (myControl) Is System.Windows.Forms.Label Then
                     If myControl.Name = "lblMove" Then myControl.ForeColor = moveColor
                 End If
@@ -589,7 +584,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("AllowPanelMoveToolStripMenuItem_Click", strMessage, 1)
+            Call RecordError("AllowPanelMoveToolStripMenuItem_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -607,7 +602,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("ExitToolStripMenuItem_Click", strMessage, 1)
+            Call RecordError("ExitToolStripMenuItem_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -618,10 +613,10 @@ ErrHandler:
         ' Only the check state and the log change here.
         If PreventPanelOverlapToolStripMenuItem.Checked = False Then
             PreventPanelOverlapToolStripMenuItem.Checked = True
-            Call RecordSysLogItem("PreventPanelOverlapToolStripMenuItem_Click", "Prevent panel overlap option was selected", 0)
+            Call RecordSysLogItem("PreventPanelOverlapToolStripMenuItem_Click", "Prevent panel overlap option was selected", eLogMessageType.scINFO)
         Else
             PreventPanelOverlapToolStripMenuItem.Checked = False
-            Call RecordSysLogItem("PreventPanelOverlapToolStripMenuItem_Click", "Allow panel overlap option was selected", 0)
+            Call RecordSysLogItem("PreventPanelOverlapToolStripMenuItem_Click", "Allow panel overlap option was selected", eLogMessageType.scINFO)
         End If
 
 
@@ -629,7 +624,7 @@ ErrHandler:
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("PreventPanelOverlapToolStripMenuItem_Click", strMessage, 1)
+            Call RecordError("PreventPanelOverlapToolStripMenuItem_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -681,25 +676,25 @@ ErrHandler:
             iActiveSrcIndex = 0
 
             'Reset all panel displayed items to make sure they are initialized properly
-            Call Panels_SetInitialChans(16383)
-            Call Panels_UpdatePanelAlphas(10)
-            Call Panels_UpdatePanelAlphas(20)
-            Call Panels_UpdatePanelAlphas(30)
-            Call Panels_UpdatePanelAlphas(40)
-            Call Panels_UpdateActiveChannel(16383, 16383, 16383, 7)
-            Call Panels_UpdateOptoAssoc(16383)
-            Call Buttons_UpdateButtonData(16383)
-            Call Buttons_UpdateButtonTally(16383, 0, 16383)
-            Call Panels_UpdateSignalPresentStatus(16383)
+            Call Panels_SetInitialChans(gcNOTDEFINED)
+            Call Panels_UpdatePanelAlphas(gcALPHAS_INPT)
+            Call Panels_UpdatePanelAlphas(gcALPHAS_OUTPT)
+            Call Panels_UpdatePanelAlphas(gcALPHAS_OPTO)
+            Call Panels_UpdatePanelAlphas(gcALPHAS_RELAY)
+            Call Panels_UpdateActiveChannel(gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, 7)
+            Call Panels_UpdateOptoAssoc(gcNOTDEFINED)
+            Call Buttons_UpdateButtonData(gcNOTDEFINED)
+            Call Buttons_UpdateButtonTally(gcNOTDEFINED, gcTALLY_UPDATE_ALL, gcNOTDEFINED)
+            Call Panels_UpdateSignalPresentStatus(gcNOTDEFINED)
 
-            Call RecordSysLogItem("LoadProfileToolStripMenuItem_Click", "New panel configuration '" & sysinfo.strPanelCfgFile & " was loaded", 0)
+            Call RecordSysLogItem("LoadProfileToolStripMenuItem_Click", "New panel configuration '" & sysinfo.strPanelCfgFile & " was loaded", eLogMessageType.scINFO)
         End If
 
         Exit Sub
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("LoadProfileToolStripMenuItem_Click", strMessage, 1)
+            Call RecordError("LoadProfileToolStripMenuItem_Click", strMessage, scERROR)
         End If
     End Sub
 
@@ -714,18 +709,18 @@ ErrHandler:
         ' calls it with False and is logged as a close request.
         If ConnectPrimarySrvToolStripMenuItem.Tag = CByte(0) Then
             Call Socket_Disconnect(True)
-            Call RecordSysLogItem("ConnectPrimarySrvToolStripMenuItem_Click", "IP Connection Open Request Was Serviced", 0)
+            Call RecordSysLogItem("ConnectPrimarySrvToolStripMenuItem_Click", "IP Connection Open Request Was Serviced", eLogMessageType.scINFO)
 
         Else
             Call Socket_Disconnect(False)
-            Call RecordSysLogItem("ConnectPrimarySrvToolStripMenuItem_Click", "IP Connection Close Request Was Serviced", 0)
+            Call RecordSysLogItem("ConnectPrimarySrvToolStripMenuItem_Click", "IP Connection Close Request Was Serviced", eLogMessageType.scINFO)
         End If
 
         Exit Sub
 ErrHandler:
         If Err.Number <> 0 Then
             strMessage = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            Call RecordError("ConnectPrimarySrvToolStripMenuItem_Click", strMessage, 1)
+            Call RecordError("ConnectPrimarySrvToolStripMenuItem_Click", strMessage, scERROR)
         End If
     End Sub
 

@@ -63,7 +63,7 @@ ErrorHandler:
                         & Err.Source & vbCrLf & Err.Description
 
             ' Record the error.
-            RecordError("frmMain_Load", sErrorMsg, 1)
+            RecordError("frmMain_Load", sErrorMsg, scERROR)
 
         End If
 
@@ -112,7 +112,7 @@ ExitProc:
         Call Util_RegCheck()
 
         ' Application has started without errors
-        Call RecordSysLogItem("frmMain_Load", "Application Startup", 0)
+        Call RecordSysLogItem("frmMain_Load", "Application Startup", eLogMessageType.scINFO)
 
         tsslCfgFileName.Text = sysinfo.strPanelCfgFile
 
@@ -155,7 +155,7 @@ ErrorHandler:
                         & Err.Source & vbCrLf & Err.Description
 
             ' Record the error.
-            RecordError("frmMain_Load", sErrorMsg, 1)
+            RecordError("frmMain_Load", sErrorMsg, scERROR)
 
         End If
 
@@ -188,7 +188,7 @@ ExitProc:
             End If
 
             ' We are exiting this software
-            Call RecordSysLogItem("frmMain_Disposed", "Application was closed", 0)
+            Call RecordSysLogItem("frmMain_Disposed", "Application was closed", eLogMessageType.scINFO)
 
         End If
 
@@ -208,7 +208,7 @@ ErrorHandler:
                         & Err.Source & vbCrLf & Err.Description
 
             ' Record the error.
-            RecordError("frmMain_Disposed", sErrorMsg, 1)
+            RecordError("frmMain_Disposed", sErrorMsg, scERROR)
 
         End If
 
@@ -236,7 +236,7 @@ ErrorHandler:
                         & Err.Source & vbCrLf & Err.Description
 
             ' Record the error.
-            RecordError("frmMain_Resize", sErrorMsg, 1)
+            RecordError("frmMain_Resize", sErrorMsg, scERROR)
 
         End If
 
@@ -268,7 +268,7 @@ ErrorHandler:
                         & Err.Source & vbCrLf & Err.Description
 
             ' Record the error.
-            RecordError("tmrRecvDecode_Tick", sErrorMsg, 1)
+            RecordError("tmrRecvDecode_Tick", sErrorMsg, scERROR)
 
         End If
 
@@ -279,7 +279,7 @@ ExitProc:
     End Sub
 
     Private Sub tmrGeneral_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrGeneral.Tick
-        Dim iXpoint As XpointInformation
+        Dim xpoint As XpointInformation
 
         On Error GoTo ErrorHandler
 
@@ -314,11 +314,11 @@ ExitProc:
 
                         If optocfg(i).iMomTimer = 0 Then
                             ' This timer just expired, close the contacts on the relay
-                            iXpoint.iOptions = 96 'Set flags to close gang 
-                            iXpoint.iInpt = i ' Opto iso index
-                            iXpoint.iOutpt = 0
-                            iXpoint.iGain = 16383
-                            MsgTx_LoadXpointCmnd(iXpoint)
+                            xpoint.iOptions = gcLP_OPTO_OFF 'Set flags to close gang 
+                            xpoint.iInpt = i ' Opto iso index
+                            xpoint.iOutpt = 0
+                            xpoint.iGain = 16383
+                            MsgTx_LoadXpointCmnd(xpoint)
                         End If
 
                     End If
@@ -399,13 +399,13 @@ ExitProc:
             ' reconnect.
             If iNoSignalColorUpdateDelay = 3 Then
 
-                If iNoSignalLabelColor = 0 Then
-                    iNoSignalLabelColor = 1 'Flash Color
+                If iNoSignalLabelColor = gcNOSIGALCOLOR_GREY Then
+                    iNoSignalLabelColor = gcNOSIGALCOLOR_RED 'Flash Color
                 Else
-                    iNoSignalLabelColor = 0 'Normal Back Colors
+                    iNoSignalLabelColor = gcNOSIGALCOLOR_GREY 'Normal Back Colors
                 End If
 
-                Panels_UpdateSignalPresentStatus(16383) 'Update Panel No Signal Labels
+                Panels_UpdateSignalPresentStatus(gcNOTDEFINED) 'Update Panel No Signal Labels
                 iNoSignalColorUpdateDelay = 0
 
             Else
@@ -427,7 +427,7 @@ ExitProc:
             iGainFaderUpdateDelay = iGainFaderUpdateDelay - 1
 
             If iGainFaderUpdateDelay = 0 Then
-                i = 16383
+                i = gcNOTDEFINED
                 Panels_UpdateGainValue(i)
             End If
 
@@ -445,9 +445,9 @@ ExitProc:
                 Else
                     iActiveSrcIndex = 0
                 End If
-                Panels_UpdateActiveChannel(16383, 16383, 16383, 1)
+                Panels_UpdateActiveChannel(gcNOTDEFINED, gcNOTDEFINED, gcNOTDEFINED, 1)
                 'Restart the countdown to the next active check on "Sources"
-                iActiveSourceUpdateCounter = 15
+                iActiveSourceUpdateCounter = gcACTIVESOURCEUPDATE_RESET
             Else
                 iActiveSourceUpdateCounter = iActiveSourceUpdateCounter - 1
             End If
@@ -493,7 +493,7 @@ ExitProc:
                         bWaitingForServerPasswordOK = False
                         bDisplaySetupDialog = False
                         sLoginPassword = ""
-                        Call RecordError("OK_Click", "Unable To Establish Connection To Server At Specified I.P. Address", 1)
+                        Call RecordError("OK_Click", "Unable To Establish Connection To Server At Specified I.P. Address", scERROR)
                     End If
                 End If
             Else
@@ -507,7 +507,7 @@ ExitProc:
                     bWaitingForServerPasswordOK = False
                     bDisplaySetupDialog = False
                     sLoginPassword = ""
-                    Call RecordError("OK_Click", "Unable To Establish Connection To Server At Specified I.P. Address", 1)
+                    Call RecordError("OK_Click", "Unable To Establish Connection To Server At Specified I.P. Address", scERROR)
                 End If
             End If
         End If
@@ -534,7 +534,7 @@ ErrorHandler:
                         & Err.Source & vbCrLf & Err.Description
 
             ' Record the error.
-            RecordError("tmrGeneral_Tick", sErrorMsg, 1)
+            RecordError("tmrGeneral_Tick", sErrorMsg, scERROR)
 
         End If
 

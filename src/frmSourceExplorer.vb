@@ -31,51 +31,51 @@ Public Class frmSourceExplorer
 
         lPanelCount = pnlinfo.Length()
         ' At most 28 panels, and both the count and the index are checked against that limit.
-        If lPanelCount > 28 Then
-            RecordError("frmSourceExplorer_Load", "Invalid Number Of Panels Defined(" & lPanelCount & ")", vbOK)
+        If lPanelCount > gcMAXPANELS Then
+            RecordError("frmSourceExplorer_Load", "Invalid Number Of Panels Defined(" & lPanelCount & ")", scERROR)
             Me.Close()
             Exit Sub
         End If
-        If iServicingPanelIndex >= pnlinfo.Length() Or iServicingPanelIndex >= 28 Then
-            RecordError("frmSourceExplorer_Load", "Invalid Panel Index Value(" & iServicingPanelIndex & ")", vbOK)
+        If iServicingPanelIndex >= pnlinfo.Length() Or iServicingPanelIndex >= gcMAXPANELS Then
+            RecordError("frmSourceExplorer_Load", "Invalid Panel Index Value(" & iServicingPanelIndex & ")", scERROR)
             Me.Close()
             Exit Sub
         End If
         If iServicingPanelIndex >= lPanelCount Then
-            RecordError("frmSourceExplorer_Load", "Invalid Panel Index Value(" & iServicingPanelIndex & ")", vbOK)
+            RecordError("frmSourceExplorer_Load", "Invalid Panel Index Value(" & iServicingPanelIndex & ")", scERROR)
             Me.Close()
             Exit Sub
         End If
 
-        If pnlinfo(iServicingPanelIndex).iPanelType = 50 Then
-            If iCurrentLabelSelectionType = 30 Then
+        If pnlinfo(iServicingPanelIndex).iPanelType = gcPNLTYPE_STDOPTRELASSOC Then
+            If iCurrentLabelSelectionType = gcALPHAS_OPTO Then
                 ' The 8192 limit is checked before the title below uses the same value as an index
                 ' into the sort tables.
-                If lButtonOutput >= 8192 Then
-                    RecordError("frmSourceExplorer_Load", "Panel Relay Value Is Invalid(" & (lButtonOutput + 1) & ")", vbOK)
+                If lButtonOutput >= gcMAXRELAYS Then
+                    RecordError("frmSourceExplorer_Load", "Panel Relay Value Is Invalid(" & (lButtonOutput + 1) & ")", scERROR)
                     Me.Close()
                     Exit Sub
                 End If
             End If
         Else
-            If iCurrentLabelSelectionType = 10 Then
-                If pnlinfo(iServicingPanelIndex).iControlMode = 2 Then
-                    If lButtonDeviceID >= 8192 Then
-                        RecordError("frmSourceExplorer_Load", "Panel DeviceID Value Is Invalid(" & lButtonDeviceID & ")", vbOK)
+            If iCurrentLabelSelectionType = gcALPHAS_INPT Then
+                If pnlinfo(iServicingPanelIndex).iControlMode = gcPANEL_ASSOC_DEVID Then
+                    If lButtonDeviceID >= gcMAXDEVICEIDS Then
+                        RecordError("frmSourceExplorer_Load", "Panel DeviceID Value Is Invalid(" & lButtonDeviceID & ")", scERROR)
                         Me.Close()
                         Exit Sub
                     End If
                 Else
-                    If lButtonOutput >= 8192 Then
-                        RecordError("frmSourceExplorer_Load", "Panel Output Value Is Invalid(" & (lButtonOutput + 1) & ")", vbOK)
+                    If lButtonOutput >= gcMAXOUTCHANS Then
+                        RecordError("frmSourceExplorer_Load", "Panel Output Value Is Invalid(" & (lButtonOutput + 1) & ")", scERROR)
                         Me.Close()
                         Exit Sub
                     End If
                 End If
-            ElseIf iCurrentLabelSelectionType = 20 Then
-                If pnlinfo(iServicingPanelIndex).iControlMode = 1 Then
-                    If lButtonInput >= 8192 Then
-                        RecordError("frmSourceExplorer_Load", "Panel Input Value Is Invalid(" & lButtonInput & ")", vbOK)
+            ElseIf iCurrentLabelSelectionType = gcALPHAS_OUTPT Then
+                If pnlinfo(iServicingPanelIndex).iControlMode = gcPANEL_ASSOC_INPUT Then
+                    If lButtonInput >= gcMAXINCHANS Then
+                        RecordError("frmSourceExplorer_Load", "Panel Input Value Is Invalid(" & lButtonInput & ")", scERROR)
                         Me.Close()
                         Exit Sub
                     End If
@@ -85,8 +85,8 @@ Public Class frmSourceExplorer
 
         Dim lListChanIndex As Integer
         Select Case iCurrentLabelSelectionType
-            Case 10
-                If pnlinfo(iServicingPanelIndex).iControlMode = 2 Then
+            Case gcALPHAS_INPT
+                If pnlinfo(iServicingPanelIndex).iControlMode = gcPANEL_ASSOC_DEVID Then
                     ' D4 zero-pads to four digits. Channel fields are zero-based and shown
                     ' one-based, so output 41 appears as "[0042]", while device ID 7 appears
                     ' unchanged as "[0007]".
@@ -96,23 +96,23 @@ Public Class frmSourceExplorer
                     Me.Text = "Source Selection - " + saOutptAlphas(lListChanIndex) + "[" + String.Format("{0:D4}", (lButtonOutput + 1)) + "]"
                 End If
 
-            Case 20
-                If pnlinfo(iServicingPanelIndex).iPanelType = 10 Then
+            Case gcALPHAS_OUTPT
+                If pnlinfo(iServicingPanelIndex).iPanelType = gcPNLTYPE_STDXYALPHASEL Then
                     Me.Text = "Output Selection - XY Type Panel"
                 Else
                     lListChanIndex = iaInptSortR(lButtonInput)
                     Me.Text = "Output Selection - " + saInptAlphas(lListChanIndex) + "[" + String.Format("{0:D4}", (lButtonInput + 1)) + "]"
                 End If
 
-            Case 30
+            Case gcALPHAS_OPTO
                 lListChanIndex = iaRelaySortR(lButtonOutput)
                 Me.Text = "Source Selection - " + saRelayAlphas(lListChanIndex) + "[" + String.Format("{0:D4}", (lButtonOutput + 1)) + "]"
 
-            Case 40
+            Case gcALPHAS_RELAY
                 Me.Text = "Relay Selection - Opto/Relay Association Type Panel"
 
             Case Else
-                RecordError("frmSourceExplorer_Load", "Invalid Label Type Value(" & iCurrentLabelSelectionType & ")", vbOK)
+                RecordError("frmSourceExplorer_Load", "Invalid Label Type Value(" & iCurrentLabelSelectionType & ")", scERROR)
                 Me.Close()
                 Exit Sub
         End Select
@@ -127,7 +127,7 @@ ErrorHandler:
         If Err.Number <> 0 Then
             sMessage = "Error # " & Str(Err.Number) & " was generated by " _
                        & Err.Source & vbCrLf & Err.Description
-            RecordError("frmSourceExplorer_Load", sMessage, vbOK)
+            RecordError("frmSourceExplorer_Load", sMessage, scERROR)
         End If
     End Sub
 
@@ -145,7 +145,7 @@ ErrorHandler:
         If Err.Number <> 0 Then
             sMessage = "Error # " & Str(Err.Number) & " was generated by " _
                        & Err.Source & vbCrLf & Err.Description
-            RecordError("frmSourceExplorer_Resize", sMessage, vbOK)
+            RecordError("frmSourceExplorer_Resize", sMessage, scERROR)
         End If
     End Sub
 
@@ -156,19 +156,19 @@ ErrorHandler:
 
         ' Resetting to 16383 marks that no panel is being serviced. The same reset is made on
         ' Leave, Deactivate, Escape and after a handled selection.
-        iServicingPanelIndex = 16383
+        iServicingPanelIndex = gcNOTDEFINED
         Exit Sub
 
 ErrorHandler:
         If Err.Number <> 0 Then
             sMessage = "Error # " & Str(Err.Number) & " was generated by " _
                        & Err.Source & vbCrLf & Err.Description
-            RecordError("frmSourceExplorer_Disposed", sMessage, vbOK)
+            RecordError("frmSourceExplorer_Disposed", sMessage, scERROR)
         End If
     End Sub
 
     Private Sub frmSourceExplorer_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Leave
-        iServicingPanelIndex = 16383
+        iServicingPanelIndex = gcNOTDEFINED
     End Sub
 
     ''' <summary>
@@ -176,7 +176,7 @@ ErrorHandler:
     ''' only while this window is the active one.
     ''' </summary>
     Private Sub frmSourceExplorer_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
-        iServicingPanelIndex = 16383
+        iServicingPanelIndex = gcNOTDEFINED
     End Sub
 
     Private Sub frmSourceExplorer_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
@@ -190,7 +190,7 @@ ErrorHandler:
 
         ' Chr(27) is the Escape key.
         If e.KeyChar = Chr(27) Then
-            iServicingPanelIndex = 16383
+            iServicingPanelIndex = gcNOTDEFINED
             Me.Close()
         End If
 
@@ -200,19 +200,15 @@ ErrorHandler:
         If Err.Number <> 0 Then
             sMessage = "Error # " & Str(Err.Number) & " was generated by " _
                        & Err.Source & vbCrLf & Err.Description
-            RecordError("tvSourceSelect_KeyPress", sMessage, vbOK)
+            RecordError("tvSourceSelect_KeyPress", sMessage, scERROR)
 
         End If
     End Sub
 
     Private Sub tvSourceSelect_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvSourceSelect.NodeMouseDoubleClick
-        Dim bIndicator As Boolean
-
         ' ServiceMouseClick closes the form itself after a handled selection.
-        bIndicator = SourceExplorer_ServiceMouseClick(sender, e)
-
-        If bIndicator = True Then
-            iServicingPanelIndex = 16383
+        If SourceExplorer_ServiceMouseClick(sender, e) = True Then
+            iServicingPanelIndex = gcNOTDEFINED
             Me.Close()
         End If
     End Sub
@@ -226,14 +222,11 @@ ErrorHandler:
         'bypass the "rescan" when the tagging is done, thus speeding up the selection operation.
 
         If pnlinfo(iServicingPanelIndex).bAutoTake = True Then Exit Sub
-        Dim bIndicator As Boolean
 
         ' Reached only on panels without auto-take, since auto-take panels act on double-click
         ' alone.
-        bIndicator = SourceExplorer_ServiceMouseClick(sender, e)
-
-        If bIndicator = True Then
-            iServicingPanelIndex = 16383
+        If SourceExplorer_ServiceMouseClick(sender, e) = True Then
+            iServicingPanelIndex = gcNOTDEFINED
             Me.Close()
         End If
     End Sub
@@ -253,7 +246,7 @@ ErrorHandler:
         ' for group nodes.
         lBtnSelectedIndex = CInt(e.Node.Tag)
         Select Case iCurrentLabelSelectionType
-            Case 10
+            Case gcALPHAS_INPT
                 ' The test is ">" so the OFF node (Tag = iNumIns) passes and is mapped through
                 ' iaInptSortR, which therefore needs an entry at index iNumIns. Group nodes leave
                 ' here only while iNumIns is below 16383.
@@ -264,7 +257,7 @@ ErrorHandler:
                 pnlinfo(iServicingPanelIndex).lblPresetChan.Text = saInptAlphas(lNodeSelectedIndex)
                 pnlinfo(iServicingPanelIndex).iPresetChan = lBtnSelectedIndex
                 If pnlinfo(iServicingPanelIndex).bAutoTake = True Then
-                    If pnlinfo(iServicingPanelIndex).iControlMode = 2 Then
+                    If pnlinfo(iServicingPanelIndex).iControlMode = gcPANEL_ASSOC_DEVID Then
                         ' Captured before preset exchange rewrites iPresetChan, so the command
                         ' below still sends the newly chosen source and not the exchanged one.
                         lBtnActiveIndex = pnlinfo(iServicingPanelIndex).iPresetChan
@@ -275,7 +268,7 @@ ErrorHandler:
                                        ") is already on a bus that this panel has been associated with. This selection will not be executed."
                             MsgBox(sMessage, vbExclamation)
                             RecordError("SourceExplorer_ServiceMouseClick", "Doublepunch Error Pnl(" & iServicingPanelIndex & ") Source(" & _
-                                        saInptAlphas(lNodeSelectedIndex) & ")", 0)
+                                        saInptAlphas(lNodeSelectedIndex) & ")", eLogMessageType.scINFO)
                         Else
                             'for standard panels, if preset exchange is turned on, then put the 
                             'active source in the preset channel cell and the preset source goes
@@ -289,7 +282,7 @@ ErrorHandler:
                             End If
                             ' In device-ID mode, neither OFF (index iNumIns) nor a device ID of
                             ' 8192 or more is sent.
-                            If lBtnActiveIndex < sysinfo.iNumIns And lDeviceID < 8192 Then
+                            If lBtnActiveIndex < sysinfo.iNumIns And lDeviceID < gcMAXDEVICEIDS Then
                                 Call MsgTx_LoadDevIDSrcSelCmnd(lDeviceID, lBtnActiveIndex)
                             End If
                         End If
@@ -300,7 +293,7 @@ ErrorHandler:
                         xpointinfo = New XpointInformation
                         xpointinfo.iOutpt = pnlinfo(iServicingPanelIndex).iOutpt
                         xpointinfo.iInpt = pnlinfo(iServicingPanelIndex).iPresetChan
-                        xpointinfo.iOptions = 1028
+                        xpointinfo.iOptions = gcLP_TAKE_ON
                         Call MsgTx_LoadXpointCmnd(xpointinfo)
                         'for standard panels, if preset exchange is turned on, then put the 
                         'active source in the preset channel cell and the preset source goes
@@ -320,13 +313,13 @@ ErrorHandler:
                     End If
                 End If
 
-            Case 20
+            Case gcALPHAS_OUTPT
                 If lBtnSelectedIndex > sysinfo.iNumOuts Then Exit Function
                 lNodeSelectedIndex = iaOutptSortR(lBtnSelectedIndex)
                 ' XY panels (type 10) retarget the controlled output and refresh everything shown
                 ' for it. Its active source comes from Panels_LookupActiveSource, not from the
                 ' tree.
-                If pnlinfo(iServicingPanelIndex).iPanelType = 10 Then
+                If pnlinfo(iServicingPanelIndex).iPanelType = gcPNLTYPE_STDXYALPHASEL Then
                     pnlinfo(iServicingPanelIndex).lblCurrentCtlChan.Text = saOutptAlphas(lNodeSelectedIndex)
                     pnlinfo(iServicingPanelIndex).iOutpt = lBtnSelectedIndex
 
@@ -350,7 +343,7 @@ ErrorHandler:
                             pnlinfo(iServicingPanelIndex).lblActiveChan.Text = saInptAlphas(lNodeSelectedIndex)
                         End If
                     End If
-                ElseIf pnlinfo(iServicingPanelIndex).iControlMode = 1 Then
+                ElseIf pnlinfo(iServicingPanelIndex).iControlMode = gcPANEL_ASSOC_INPUT Then
                     pnlinfo(iServicingPanelIndex).lblPresetChan.Text = saOutptAlphas(lNodeSelectedIndex)
                     pnlinfo(iServicingPanelIndex).iPresetChan = lBtnSelectedIndex
                     'if autotake is true the just load the variable. if not true, then preset procedure
@@ -360,7 +353,7 @@ ErrorHandler:
                     End If
                 End If
 
-            Case 30
+            Case gcALPHAS_OPTO
                 If lBtnSelectedIndex > sysinfo.iNumOptos Then Exit Function
                 lNodeSelectedIndex = iaOptoSortR(lBtnSelectedIndex)
                 pnlinfo(iServicingPanelIndex).lblPresetChan.Text = saOptoAlphas(lNodeSelectedIndex)
@@ -374,13 +367,13 @@ ErrorHandler:
                         relayinfo.iAssocIO = pnlinfo(iServicingPanelIndex).iPresetChan
                         relayinfo.iCtlOptions = 2
                     Else
-                        relayinfo.iAssocIO = 16383
+                        relayinfo.iAssocIO = gcNOTDEFINED
                         relayinfo.iCtlOptions = 1
                     End If
                     Call MsgTx_LoadOptoRelayConfig(relayinfo)
                 End If
 
-            Case 40
+            Case gcALPHAS_RELAY
                 ' This uses ">=", unlike the other cases. The relay tree has no OFF node, so any
                 ' out-of-range tag, group nodes included, just clears the relay test image and
                 ' leaves the form open.
@@ -424,7 +417,7 @@ ErrorHandler:
         End Select
 
         ' Only a handled case reaches this point. Range exits and Case Else leave the form open.
-        iServicingPanelIndex = 16383
+        iServicingPanelIndex = gcNOTDEFINED
         Me.Close()
 
         Exit Function
@@ -434,7 +427,7 @@ ErrorHandler:
             sMessage = "Error # " & Str(Err.Number) & " was generated by " _
                        & Err.Source & vbCrLf & Err.Description
             ' Errors from single and double clicks are both logged under this name.
-            RecordError("tvSourceSelect_NodeMouseDoubleClick", sMessage, 0)
+            RecordError("tvSourceSelect_NodeMouseDoubleClick", sMessage, eLogMessageType.scINFO)
         End If
     End Function
 
@@ -457,7 +450,7 @@ ErrorHandler:
 
         Dim lPanelUserGroupIndex As Integer = pnlinfo(iServicingPanelIndex).iUserGroup
         If lPanelUserGroupIndex >= groups.iCount Then
-            RecordError("LoadTree", "Panel Assigned To An Invalid User Group(" & lPanelUserGroupIndex & ")", vbOK)
+            RecordError("LoadTree", "Panel Assigned To An Invalid User Group(" & lPanelUserGroupIndex & ")", scERROR)
             Exit Sub
         End If
 
@@ -467,18 +460,18 @@ ErrorHandler:
         ' when selected. Channels use the note icon (0) and OFF uses the stop icon (4).
         tvSourceSelect.ImageIndex = 3
         tvSourceSelect.SelectedImageIndex = 2
-        tvSourceSelect.Tag = 16383
+        tvSourceSelect.Tag = gcNOTDEFINED
         tvSourceSelect.ShowNodeToolTips = True
 
         Dim sListAlpha As String
         Select Case iCurrentLabelSelectionType
-            Case 10
+            Case gcALPHAS_INPT
                 lDisplayListCount = groups.group(lPanelUserGroupIndex).iInListCount
-            Case 20
+            Case gcALPHAS_OUTPT
                 lDisplayListCount = groups.group(lPanelUserGroupIndex).iOutListCount
-            Case 30
+            Case gcALPHAS_OPTO
                 lDisplayListCount = groups.group(lPanelUserGroupIndex).iOptoListCount
-            Case 40
+            Case gcALPHAS_RELAY
                 lDisplayListCount = groups.group(lPanelUserGroupIndex).iRelayListCount
             Case Else
                 Exit Sub
@@ -486,21 +479,21 @@ ErrorHandler:
 
         If lDisplayListCount = 0 Then Exit Sub
         ' Counts over 1024 are refused outright rather than truncated.
-        If lDisplayListCount > 1024 Then
-            RecordError("LoadTree", "Invalid Display List Count(" & lDisplayListCount & ")", vbOK)
+        If lDisplayListCount > gcMAXDLISTS Then
+            RecordError("LoadTree", "Invalid Display List Count(" & lDisplayListCount & ")", scERROR)
             Exit Sub
         End If
 
         tvSourceSelect.BeginUpdate()
         iInvalidChanFlag = 0
         Select Case iCurrentLabelSelectionType
-            Case 10
+            Case gcALPHAS_INPT
                 For lSortedListIndex = 0 To (lDisplayListCount - 1)
                     lIdListChanIndex = groups.group(lPanelUserGroupIndex).iaInList(lSortedListIndex)
                     ' Display list indices past the alpha table are skipped without a log entry.
                     If lIdListChanIndex < saIdlistAlphas.Length Then
                         With tvSourceSelect.Nodes.Add(saIdlistAlphas(iaIdlistSortR(lIdListChanIndex)))
-                            .Tag = 16383
+                            .Tag = gcNOTDEFINED
                             .ToolTipText = ""
                             lIDListChanCount = Idlist(lIdListChanIndex).iChanCount
                             For lListIndex = 0 To (lIDListChanCount - 1)
@@ -508,7 +501,7 @@ ErrorHandler:
                                 ' Out-of-range channels are logged one-based, left out of the
                                 ' tree, and reported together once the tree is built.
                                 If lChan >= sysinfo.iNumIns Then
-                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", 0)
+                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", eLogMessageType.scINFO)
                                     iInvalidChanFlag = 1
                                 Else
                                     lListChanIndex = iaInptSortR(lChan)
@@ -536,18 +529,18 @@ ErrorHandler:
                     .SelectedImageIndex = 4
                 End With
 
-            Case 20
+            Case gcALPHAS_OUTPT
                 For lSortedListIndex = 0 To (lDisplayListCount - 1)
                     lIdListChanIndex = groups.group(lPanelUserGroupIndex).iaOutList(lSortedListIndex)
                     If lIdListChanIndex < saOdlistAlphas.Length Then
                         With tvSourceSelect.Nodes.Add(saOdlistAlphas(iaOdlistSortR(lIdListChanIndex)))
-                            .Tag = 16383
+                            .Tag = gcNOTDEFINED
                             .ToolTipText = ""
                             lIDListChanCount = Odlist(lIdListChanIndex).iChanCount
                             For lListIndex = 0 To (lIDListChanCount - 1)
                                 lChan = Odlist(lIdListChanIndex).chan(lListIndex)
                                 If lChan >= sysinfo.iNumOuts Then
-                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", 0)
+                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", eLogMessageType.scINFO)
                                     iInvalidChanFlag = 1
                                 Else
                                     lListChanIndex = iaOutptSortR(lChan)
@@ -572,18 +565,18 @@ ErrorHandler:
                     .SelectedImageIndex = 4
                 End With
 
-            Case 30
+            Case gcALPHAS_OPTO
                 For lSortedListIndex = 0 To (lDisplayListCount - 1)
                     lIdListChanIndex = groups.group(lPanelUserGroupIndex).iaOptoList(lSortedListIndex)
                     If lIdListChanIndex < saOPdlistAlphas.Length Then
                         With tvSourceSelect.Nodes.Add(saOPdlistAlphas(iaOPdlistSortR(lIdListChanIndex)))
-                            .Tag = 16383
+                            .Tag = gcNOTDEFINED
                             .ToolTipText = ""
                             lIDListChanCount = OPdlist(lIdListChanIndex).iChanCount
                             For lListIndex = 0 To (lIDListChanCount - 1)
                                 lChan = OPdlist(lIdListChanIndex).chan(lListIndex)
                                 If lChan >= sysinfo.iNumOptos Then
-                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", 0)
+                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", eLogMessageType.scINFO)
                                     iInvalidChanFlag = 1
                                 Else
                                     lListChanIndex = iaOptoSortR(lChan)
@@ -607,18 +600,18 @@ ErrorHandler:
                     .ImageIndex = 4
                     .SelectedImageIndex = 4
                 End With
-            Case 40
+            Case gcALPHAS_RELAY
                 For lSortedListIndex = 0 To (lDisplayListCount - 1)
                     lIdListChanIndex = groups.group(lPanelUserGroupIndex).iaRelayList(lSortedListIndex)
                     If lIdListChanIndex < saRdlistAlphas.Length Then
                         With tvSourceSelect.Nodes.Add(saRdlistAlphas(iaRdlistSortR(lIdListChanIndex)))
-                            .Tag = 16383
+                            .Tag = gcNOTDEFINED
                             .ToolTipText = ""
                             lIDListChanCount = Rdlist(lIdListChanIndex).iChanCount
                             For lListIndex = 0 To (lIDListChanCount - 1)
                                 lChan = Rdlist(lIdListChanIndex).chan(lListIndex)
                                 If lChan >= sysinfo.iNumRelays Then
-                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", 0)
+                                    RecordError("LoadTree", "Invalid Channel(" & (lChan + 1) & ") In Display List(" & lIdListChanIndex & ")", eLogMessageType.scINFO)
                                     iInvalidChanFlag = 1
                                 Else
                                     lListChanIndex = iaRelaySortR(lChan)
@@ -642,16 +635,16 @@ ErrorHandler:
 
         ' Preselects the preset for types 10 and 30 and the controlled output for types 20 and 40.
         Select Case iCurrentLabelSelectionType
-            Case 10
+            Case gcALPHAS_INPT
                 tvSourceSelect.SelectedNode = SourceExplorer_FindChanNode(tvSourceSelect, pnlinfo(iServicingPanelIndex).iPresetChan)
-            Case 20
+            Case gcALPHAS_OUTPT
                 tvSourceSelect.SelectedNode = SourceExplorer_FindChanNode(tvSourceSelect, pnlinfo(iServicingPanelIndex).iOutpt)
-            Case 30
+            Case gcALPHAS_OPTO
                 tvSourceSelect.SelectedNode = SourceExplorer_FindChanNode(tvSourceSelect, pnlinfo(iServicingPanelIndex).iPresetChan)
-            Case 40
+            Case gcALPHAS_RELAY
                 tvSourceSelect.SelectedNode = SourceExplorer_FindChanNode(tvSourceSelect, pnlinfo(iServicingPanelIndex).iOutpt)
             Case Else
-                tvSourceSelect.SelectedNode = SourceExplorer_FindChanNode(tvSourceSelect, 16383)
+                tvSourceSelect.SelectedNode = SourceExplorer_FindChanNode(tvSourceSelect, gcNOTDEFINED)
         End Select
 
         tvSourceSelect.EndUpdate()
@@ -674,7 +667,7 @@ ErrorHandler:
         If Err.Number <> 0 Then
             sMessage = "Error # " & Str(Err.Number) & " was generated by " _
                        & Err.Source & vbCrLf & Err.Description
-            RecordError("LoadTree", sMessage, vbOK)
+            RecordError("LoadTree", sMessage, scERROR)
         End If
         tvSourceSelect.EndUpdate()
     End Sub
@@ -691,7 +684,7 @@ ErrorHandler:
         Dim NthTopNode As TreeNode
 
         Try
-            If iChan <> 16383 Then
+            If iChan <> gcNOTDEFINED Then
                 For Each NthTopNode In Me.tvSourceSelect.Nodes
                     ' Tag is an Object, so this comparison is late-bound. Group nodes never match,
                     ' because their Tag is 16383 and this loop only runs for other values.
