@@ -20,7 +20,7 @@ Partial Public Class Setup
         ' With no stored panels there is nothing to edit, so the editing tab and settings group
         ' stay disabled until a new panel is created.
         If pnlinfo.Length > 0 Then
-            Call Setup_LoadEditCtls(0)
+            Call Setup_LoadEditCtls(gcNO)
             Me.btnDeletePanel.Enabled = True
             Me.TabControl2.Enabled = True
             Me.gbPanelEditPanelSettings.Enabled = True
@@ -84,9 +84,9 @@ Error_handler:
         ' The argument is 0 whenever stored panels exist, whichever entry was picked. 1 is passed
         ' only when pnlinfo is empty.
         If pnlinfo.Length > 0 Then
-            Call Setup_LoadEditCtls(0)
+            Call Setup_LoadEditCtls(gcNO)
         Else
-            Call Setup_LoadEditCtls(1)
+            Call Setup_LoadEditCtls(gcYES)
         End If
 
         ' These resets follow the reload so that they, not the reload, decide the final button
@@ -120,7 +120,7 @@ Error_handler:
     Private Sub cbPanelType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbPanelType.SelectedIndexChanged
         On Error GoTo Error_handler
         Dim iComboBoxIndx, iMaxAllowedBtns, i As Integer
-        Dim strTmp, strErrMsg As String
+        Dim strErrMsg As String
 
         ' Gain and signal-present options need an output selection past the first entry.
         ' Unchecking stops a disabled option from staying checked. Some type cases below override
@@ -372,8 +372,7 @@ Error_handler:
         ' gives 33 items, "0" to "32".
         Me.cbBtnCount.Items.Clear()
         For i = 0 To iMaxAllowedBtns
-            strTmp = i.ToString
-            Me.cbBtnCount.Items.Add(strTmp)
+            Me.cbBtnCount.Items.Add(i.ToString)
         Next
 
         ' Reselecting after the rebuild raises cbBtnCount_SelectedIndexChanged, which applies its
@@ -600,18 +599,18 @@ Error_handler:
         On Error GoTo Error_handler
 
         If cbPanelType.SelectedIndex = 2 Then 'Matrix Panel
-            If cbBtnCount.SelectedIndex > 16 Then
+            If cbBtnCount.SelectedIndex > gcMAXBUTTONS Then
                 ' Assigning SelectedIndex inside this handler raises it once more. The second pass
                 ' is already within the limit, so it goes no deeper.
-                cbBtnCount.SelectedIndex = 16
+                cbBtnCount.SelectedIndex = gcMAXBUTTONS
             End If
         ElseIf cbPanelType.SelectedIndex = 3 Then 'Laser Bank Control Panel Selected
-            If cbBtnCount.SelectedIndex > 32 Then
-                cbBtnCount.SelectedIndex = 32
+            If cbBtnCount.SelectedIndex > gcMAXBUTTONS_ONLY Then
+                cbBtnCount.SelectedIndex = gcMAXBUTTONS_ONLY
             End If
         ElseIf cbPanelType.SelectedIndex = 4 Then 'Relay Control Panel
-            If cbBtnCount.SelectedIndex > 16 Then
-                cbBtnCount.SelectedIndex = 16
+            If cbBtnCount.SelectedIndex > gcMAXBUTTONS_VERT Then
+                cbBtnCount.SelectedIndex = gcMAXBUTTONS_VERT
             End If
         End If
 

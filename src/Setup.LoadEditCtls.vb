@@ -21,18 +21,17 @@ Partial Public Class Setup
 		index = cbExistingPanels.SelectedIndex
 		' An index past the stored panels, when not creating a new one, returns and leaves every
 		' control as it was.
-		If (cNewPanel = 0) And (index >= Gvars.pnlinfo.Length) Then
+		If (cNewPanel = gcNO) And (index >= Gvars.pnlinfo.Length) Then
 			Return
 		End If
 		Dim iSelectedButtonCount As Integer
 		Dim iSelectedButtonTemplate As Integer
-		Dim szButtonCount As String
 		Dim varUsrGrp, varIn, varOut, varDev As Object
 
 
 		'Check whether or not the current selection points to an existing panel or
 		'the new panel cell.
-		If (cNewPanel = 0) Then
+		If (cNewPanel = gcNO) Then
 			'Copy the panel's crosspoint info into iPendingSelectedList so that
 			'each time an existing panel is selected  you are prompted with the correct
 			'list of selected channels.
@@ -44,7 +43,7 @@ Partial Public Class Setup
 			'Update All Other Controls To Reflect The Panels Current Status
 			Select Case Gvars.pnlinfo(index).iPanelType
 				' Fader tracking is only for type 120, so these two types disable it as the others do.
-				Case 0 'Single Bus Output Panel
+				Case gcPNLTYPE_STDSOCALPHASEL 'Single Bus Output Panel
 					tbPanelName.MaxLength = 41
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
 					cbPanelType.SelectedIndex = 0
@@ -88,7 +87,7 @@ Partial Public Class Setup
 					chkBoxEnableFaderTracking.Enabled = False
 				' The dual bus panel locks operating mode and auto take. Its output and device
 				' lists are forced to item 0.
-				Case 10 'Dual Bus Output Panel
+				Case gcPNLTYPE_STDXYALPHASEL 'Dual Bus Output Panel
 					tbPanelName.MaxLength = 41
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
 					cbPanelType.SelectedIndex = 1
@@ -133,7 +132,7 @@ Partial Public Class Setup
 					chkboxEnableOptoRelayTestBtns.Checked = False
 					chkboxEnableOptoRelayTestBtns.Enabled = False
 					chkBoxEnableFaderTracking.Enabled = False
-				Case 100 'IFB Buttonpad Templated Panel
+				Case gcPNLTYPE_STDBUTTON 'IFB Buttonpad Templated Panel
 					tbPanelName.MaxLength = 20
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
 					cbPanelType.SelectedIndex = 2
@@ -180,7 +179,7 @@ Partial Public Class Setup
 					iSelectedButtonCount = Gvars.pnlinfo(index).iBtnCount
 					' Clamp to 16 before selecting, so a larger stored count cannot select past
 					' the 0 to 16 list.
-					If iSelectedButtonCount > 16 Then iSelectedButtonCount = 16
+					If iSelectedButtonCount > gcMAXBUTTONS Then iSelectedButtonCount = gcMAXBUTTONS
 					cbBtnCount.SelectedIndex = iSelectedButtonCount
 					cbBtnCount.Enabled = True
 					iMax = Gvars.bdata.Length
@@ -201,7 +200,7 @@ Partial Public Class Setup
 						End If
 						cbBtnTemplate.Enabled = True
 					End If
-				Case 110 'IFB Top Row Templated Panel
+				Case gcPNLTYPE_BUTTONONLY 'IFB Top Row Templated Panel
 					tbPanelName.MaxLength = 20
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
 					cbPanelType.SelectedIndex = 3
@@ -251,7 +250,7 @@ Partial Public Class Setup
 					End If
 					iSelectedButtonCount = Gvars.pnlinfo(index).iBtnCount
 					' The top row panel allows up to 32 buttons.
-					If iSelectedButtonCount > 32 Then iSelectedButtonCount = 32
+					If iSelectedButtonCount > gcMAXBUTTONS_ONLY Then iSelectedButtonCount = gcMAXBUTTONS_ONLY
 					cbBtnCount.SelectedIndex = iSelectedButtonCount
 					cbBtnCount.Enabled = True
 					iMax = Gvars.bdata.Length
@@ -269,7 +268,7 @@ Partial Public Class Setup
 						End If
 						cbBtnTemplate.Enabled = True
 					End If
-				Case 120 'IFB Button GPI Panel
+				Case gcPNLTYPE_VERTBUTTON 'IFB Button GPI Panel
 					tbPanelName.MaxLength = 20
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
 					cbPanelType.SelectedIndex = 4
@@ -313,7 +312,7 @@ Partial Public Class Setup
 						chkboxDispChanControlled.Checked = False
 					End If
 					iSelectedButtonCount = Gvars.pnlinfo(index).iBtnCount
-					If iSelectedButtonCount > 16 Then iSelectedButtonCount = 16
+					If iSelectedButtonCount > gcMAXBUTTONS_VERT Then iSelectedButtonCount = gcMAXBUTTONS_VERT
 					cbBtnCount.SelectedIndex = iSelectedButtonCount
 					cbBtnCount.Enabled = True
 					iMax = Gvars.bdata.Length
@@ -333,7 +332,7 @@ Partial Public Class Setup
 					End If
 				' This is the only type that loads and enables the opto relay test option. Gain,
 				' signal-present and fader settings are loaded but locked.
-				Case 50 'Opto Relay Test Panel
+				Case gcPNLTYPE_STDOPTRELASSOC 'Opto Relay Test Panel
 					tbPanelName.MaxLength = 41
 					tbPanelName.Text = Gvars.pnlinfo(index).sPanelName
 					cbPanelType.SelectedIndex = 5
@@ -419,7 +418,7 @@ Partial Public Class Setup
 			' Types 10 and 50 skip restoring input, output and device. Their output and device
 			' lists were already forced to item 0 and disabled above. The input list keeps
 			' whatever was shown before.
-			If (Not (Gvars.pnlinfo(index).iPanelType = 10) And Not (Gvars.pnlinfo(index).iPanelType = 50)) Then
+			If (Not (Gvars.pnlinfo(index).iPanelType = gcPNLTYPE_STDXYALPHASEL) And Not (Gvars.pnlinfo(index).iPanelType = gcPNLTYPE_STDOPTRELASSOC)) Then
 				varIn = Gvars.pnlinfo(index).iInpt
 				' An input number at or above the system input count, or a sorted position past
 				' the list end, falls back to item 0.
@@ -452,7 +451,7 @@ Partial Public Class Setup
 				varDev = Gvars.pnlinfo(index).iDevID
 				' Device IDs up to 8192 are used directly as the list position. An ID beyond the
 				' list's items selects item 0.
-				If (varDev <= 8192) Then 'valid id euro main = 256 euro night 8192
+				If (varDev <= gcMAXDEVICEIDS) Then 'valid id euro main = 256 euro night 8192
 					If (cbCtlDevID.Items.Count > varDev) Then
 						cbCtlDevID.SelectedIndex = varDev
 					Else
@@ -474,18 +473,17 @@ Partial Public Class Setup
 			' and the value would be lost.
 			iSelectedButtonCount = cbBtnCount.SelectedIndex
 			cbBtnCount.Items.Clear()
-			If Gvars.pnlinfo(index).iPanelType = 110 Then
-				iMax = 32
+			If Gvars.pnlinfo(index).iPanelType = gcPNLTYPE_BUTTONONLY Then
+				iMax = gcMAXBUTTONS_ONLY
 			Else
-				iMax = 16
+				iMax = gcMAXBUTTONS
 			End If
 			' Only type 110 gets the 32 list. Types 100 and 120 were clamped to their 16 above.
 			If (iSelectedButtonCount > iMax) Then iSelectedButtonCount = 0
 			' The loop adds iMax + 1 entries ("0" to "16" or "0" to "32"), so a button count
 			' equals its list position. A count of 16 is item 16.
 			For j = 0 To iMax
-				szButtonCount = j.ToString
-				cbBtnCount.Items.Add((szButtonCount))
+				cbBtnCount.Items.Add(j.ToString)
 			Next j
 			cbBtnCount.SelectedIndex = iSelectedButtonCount
 			' Both branches return, so ErrHandler runs only when a runtime error jumps there.
@@ -499,14 +497,13 @@ Partial Public Class Setup
 			cbBtnCount.Items.Clear()
 			' A new panel starts with the 0 to 16 button list, the same range as every type except
 			' 110.
-			For j = 0 To 16
-				szButtonCount = j.ToString
-				cbBtnCount.Items.Add((szButtonCount))
+			For j = 0 To gcMAXBUTTONS
+				cbBtnCount.Items.Add(j.ToString)
 			Next j
-			cbMaxGain.SelectedIndex = 0
+			cbMaxGain.SelectedIndex = gcMAXGAIN_INDEX
 			' New panels start with the max gain list at item 0 and the min gain list at item 126.
 			' Both are disabled because the fader starts hidden.
-			cbMinGain.SelectedIndex = 126
+			cbMinGain.SelectedIndex = gcMINGAIN_INDEX
 			chkboxGainFaderVisible.Enabled = True
 			chkboxGainFaderVisible.Checked = False
 			cbMaxGain.Enabled = False
@@ -580,7 +577,7 @@ ErrHandler:
 						& Err.Source & ControlChars.CrLf & Err.Description
 			' The routine name is logged with the message so the entry can be traced to this
 			' loader.
-			Call FileIO.RecordError("Setup_LoadEditCtls", sMsg, 1)
+			Call FileIO.RecordError("Setup_LoadEditCtls", sMsg, scERROR)
 		End If
 		
 	End Sub

@@ -20,8 +20,8 @@ Partial Public Class Setup
         Dim j As Integer
         Dim k As Integer
         Dim l As Integer
-        Dim m As Object
-        Dim n As Integer
+        Dim varItemCount As Object
+        Dim iGainDb As Integer
         Dim sString As String
         ' The tooltip is local to Load; ShowAlways makes the tips appear even when the dialog is
         ' not the active window.
@@ -150,25 +150,25 @@ Partial Public Class Setup
 
         ' The panel list shows at most the first 28 entries of pnlinfo; any further panels are not
         ' listed.
-        m = pnlinfo.Length
-        If (m > 28) Then m = 28
+        varItemCount = pnlinfo.Length
+        If (varItemCount > gcMAXPANELS) Then varItemCount = gcMAXPANELS
 
         'Put names of existing panels into the panel list combo box
         cbExistingPanels.Items.Clear()
-        If m > 0 Then
-            For i = 0 To m - 1                        '0 - 27
+        If varItemCount > 0 Then
+            For i = 0 To varItemCount - 1                        '0 - 27
                 cbExistingPanels.Items.Add(pnlinfo(i).sPanelName)
             Next
         End If
 
         ' Index 0 is "Not Specified", so combo index i maps to array element i - 1; saOutptAlphas
-        ' and iaOutptSort must hold at least m entries.
-        m = sysinfo.iNumOuts
-        If (m > 8192) Then m = 8192
+        ' and iaOutptSort must hold at least varItemCount entries.
+        varItemCount = sysinfo.iNumOuts
+        If (varItemCount > gcMAXOUTCHANS) Then varItemCount = gcMAXOUTCHANS
         cbCtlOutpt.Items.Clear()
         cbCtlOutpt.Items.Add("Not Specified")
-        If m > 0 Then
-            For i = 1 To m                                                                                      '0-8191 -> 1-8192
+        If varItemCount > 0 Then
+            For i = 1 To varItemCount                                                                                      '0-8191 -> 1-8192
                 ' The bracketed number is the sort value plus one, padded to four digits, not the
                 ' list position; a sort value of 0 shows as "[0001]".
                 sString = saOutptAlphas(i - 1) & "  [" & String.Format("{0:D4}", iaOutptSort(i - 1) + 1) & "]"
@@ -176,14 +176,14 @@ Partial Public Class Setup
             Next
         End If
 
-        ' Same layout as the outputs: "Not Specified" at index 0, and input arrays need at least m
+        ' Same layout as the outputs: "Not Specified" at index 0, and input arrays need at least varItemCount
         ' entries.
-        m = sysinfo.iNumIns
-        If (m > 8192) Then m = 8192
+        varItemCount = sysinfo.iNumIns
+        If (varItemCount > gcMAXINCHANS) Then varItemCount = gcMAXINCHANS
         cbCtlInpt.Items.Clear()
         cbCtlInpt.Items.Add("Not Specified")
-        If m > 0 Then
-            For j = 1 To m                                                                                      '0-8191 -> 1-8192
+        If varItemCount > 0 Then
+            For j = 1 To varItemCount                                                                                      '0-8191 -> 1-8192
                 sString = saInptAlphas(j - 1) & "  [" & String.Format("{0:D4}", iaInptSort(j - 1) + 1) & "]"
                 cbCtlInpt.Items.Add(sString)
             Next
@@ -193,18 +193,18 @@ Partial Public Class Setup
         cbCtlDevID.Items.Add("Not Specified")
         ' The device ID list always has 8192 entries regardless of the channel counts, so combo
         ' index i is device ID i.
-        For i = 1 To 8192
+        For i = 1 To gcMAXDEVICEIDS
             sString = String.Format("{0:D4}", i)
             cbCtlDevID.Items.Add(sString)
         Next
 
         ' Unlike the other lists there is no "Not Specified" entry, so combo index k maps directly
         ' to group k.
-        m = groups.iCount
-        If (m > 1024) Then m = 1024
+        varItemCount = groups.iCount
+        If (varItemCount > gcMAXUSERGROUPS) Then varItemCount = gcMAXUSERGROUPS
         cbUserGroup.Items.Clear()
-        If m > 0 Then
-            For k = 0 To m - 1
+        If varItemCount > 0 Then
+            For k = 0 To varItemCount - 1
                 ' D3 is a minimum width, so group numbers above 999 show four digits, for example
                 ' "[1024]".
                 sString = saUgroupAlphas(k) & "  [" & String.Format("{0:D3}", iaUgroupSort(k) + 1) & "]"
@@ -222,12 +222,12 @@ Partial Public Class Setup
         cbPanelType.Items.Add("Opto/Relay Association Alpha Panel")
 
         'Put names of the button templates into the combo box list
-        m = bdata.Length
-        If (m > 1024) Then m = 1024
+        varItemCount = bdata.Length
+        If (varItemCount > gcMAXBTNTEMPLATES) Then varItemCount = gcMAXBTNTEMPLATES
         cbBtnTemplate.Items.Clear()
         cbBtnTemplate.Items.Add("No Template Specified")
-        If m > 0 Then
-            For l = 0 To m - 1
+        If varItemCount > 0 Then
+            For l = 0 To varItemCount - 1
                 sString = bdata(l).sLabel & "  [" & String.Format("{0:D3}", l + 1) & "]"
                 cbBtnTemplate.Items.Add(sString)
             Next
@@ -238,21 +238,21 @@ Partial Public Class Setup
         ' The gain scale treats 1024 as 0db with 10 counts per dB, so 1264 gives +24db and 1134
         ' gives +11db. Both lists get identical entries in the same order, so an index means the
         ' same gain in either.
-        For i = 1264 To 1024 Step -10
-            If i = 1024 Then
+        For i = gcMAXGAIN To gcUNITYGAIN Step -10
+            If i = gcUNITYGAIN Then
                 sString = "0db"
             Else
-                n = CInt((i - 1024) / 10)
-                sString = "+" & n.ToString & "db"
+                iGainDb = CInt((i - gcUNITYGAIN) / 10)
+                sString = "+" & iGainDb.ToString & "db"
             End If
             cbMaxGain.Items.Add(sString)
             cbMinGain.Items.Add(sString)
         Next
         ' Starting at 1014 avoids a second 0db entry. The last step is 4, giving -102db, so each
         ' list holds 25 + 102 = 127 entries, with 0db at index 24.
-        For i = 1014 To 0 Step -10
-            n = CInt((1024 - i) / 10)
-            sString = "-" & n.ToString & "db"
+        For i = 1014 To gcMINGAIN Step -10
+            iGainDb = CInt((gcUNITYGAIN - i) / 10)
+            sString = "-" & iGainDb.ToString & "db"
             cbMaxGain.Items.Add(sString)
             cbMinGain.Items.Add(sString)
         Next
@@ -294,7 +294,7 @@ Partial Public Class Setup
         TabControl1.SelectedIndex = 0
 
         'Record User Event
-        RecordSysLogItem("Setup_Load", "Setup Panel Options area was accessed", 0)
+        RecordSysLogItem("Setup_Load", "Setup Panel Options area was accessed", eLogMessageType.scINFO)
 
         ' Exit Sub keeps the normal path from falling into the error handler, so the access is
         ' logged only when every step succeeded.
@@ -305,7 +305,7 @@ errhandler:
             ' Str adds a leading space for positive numbers, so the text reads "Error #  5" with
             ' two spaces.
             sError = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("Setup_Load", sError, 1)
+            RecordError("Setup_Load", sError, scERROR)
         End If
     End Sub
 End Class

@@ -20,10 +20,9 @@ Partial Public Class Setup
         Dim oldbDispOutputControlled As Boolean
         Dim oldbDispAlphaSrcSel As Boolean
         Dim oldbDispBtnSymbols As Boolean
-        Dim a As Integer
         Dim ChangeThatRequireOptionReset As Boolean
         Dim PnlNumToEdit As Integer
-        Dim msg As Object
+        Dim varPanelCount As Object
         Dim panelloop As Integer
         Dim ErrDescription As String
 
@@ -40,8 +39,8 @@ Partial Public Class Setup
         ' And binds tighter than Or, so this reads iPanelIndex > 28 Or (creating And iPanelIndex =
         ' 28). iPanelIndex is the index the next new panel will get, so creation stops once
         ' indexes 0 to 27 are used.
-        If iPanelIndex > 28 Or bCreatingNewPanel = True And iPanelIndex = 28 Then
-            RecordError("btnSaveChanges_Click", "Maximum Number Of Panels Already Created", 1)
+        If iPanelIndex > gcMAXPANELS Or bCreatingNewPanel = True And iPanelIndex = gcMAXPANELS Then
+            RecordError("btnSaveChanges_Click", "Maximum Number Of Panels Already Created", scERROR)
             Return
         End If
 
@@ -71,7 +70,7 @@ Partial Public Class Setup
             ElseIf cbPanelOpMode.SelectedIndex = 2 Then
                 ' The device index is stored directly as iDevID below, so the accepted indexes 1
                 ' to 8191 become those IDs, and index 0 stores 16383.
-                If cbCtlDevID.SelectedIndex >= 8192 Then
+                If cbCtlDevID.SelectedIndex >= gcMAXDEVICEIDS Then
                     MsgBox("Invalid DeviceID Selected", MsgBoxStyle.Exclamation)
                     Exit Sub
                 ElseIf cbCtlDevID.SelectedIndex < 0 Then
@@ -143,7 +142,7 @@ Partial Public Class Setup
             ' anything else to 0.
             Select Case cbPanelType.SelectedIndex
                 Case 0
-                    pnlinfo(PnlNumToEdit).iPanelType = 0
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_STDSOCALPHASEL
                     pnlinfo(PnlNumToEdit).iBtnTemplate = 0
                     pnlinfo(PnlNumToEdit).iBtnCount = 0
                     pnlinfo(PnlNumToEdit).bAllowSumming = False
@@ -169,7 +168,7 @@ Partial Public Class Setup
                 ' Type 1 does not touch iInpt, iOutpt or iDevID, so the panel keeps the channels
                 ' it had before.
                 Case 1
-                    pnlinfo(PnlNumToEdit).iPanelType = 10
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_STDXYALPHASEL
                     pnlinfo(PnlNumToEdit).iBtnTemplate = 0
                     pnlinfo(PnlNumToEdit).iBtnCount = 0
                     ' Overrides the checkbox value assigned above, so this type always saves with
@@ -180,7 +179,7 @@ Partial Public Class Setup
                     pnlinfo(PnlNumToEdit).bDisplayButtonSymbols = False
 
                 Case 2
-                    pnlinfo(PnlNumToEdit).iPanelType = 100
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_STDBUTTON
                     pnlinfo(PnlNumToEdit).iBtnTemplate = cbBtnTemplate.SelectedIndex
                     pnlinfo(PnlNumToEdit).iBtnCount = cbBtnCount.SelectedIndex
                     pnlinfo(PnlNumToEdit).bDisplayAlphaSrcSel = chkboxAlphaChanSelectVisible.Checked
@@ -202,7 +201,7 @@ Partial Public Class Setup
                         pnlinfo(PnlNumToEdit).iDevID = cbCtlDevID.SelectedIndex
                     End If
                 Case 4
-                    pnlinfo(PnlNumToEdit).iPanelType = 120
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_VERTBUTTON
                     pnlinfo(PnlNumToEdit).iBtnTemplate = cbBtnTemplate.SelectedIndex
                     pnlinfo(PnlNumToEdit).iBtnCount = cbBtnCount.SelectedIndex
                     pnlinfo(PnlNumToEdit).bDisplayAlphaSrcSel = chkboxAlphaChanSelectVisible.Checked
@@ -227,7 +226,7 @@ Partial Public Class Setup
                         pnlinfo(PnlNumToEdit).iDevID = cbCtlDevID.SelectedIndex
                     End If
                 Case 3
-                    pnlinfo(PnlNumToEdit).iPanelType = 110
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_BUTTONONLY
                     pnlinfo(PnlNumToEdit).iBtnTemplate = cbBtnTemplate.SelectedIndex
                     pnlinfo(PnlNumToEdit).iBtnCount = cbBtnCount.SelectedIndex
                     pnlinfo(PnlNumToEdit).bDisplayAlphaSrcSel = False
@@ -251,19 +250,19 @@ Partial Public Class Setup
                 ' Type 5 keeps its previous channels and turns off the features assigned above,
                 ' except that opto relay test buttons follow their checkbox.
                 Case 5
-                    pnlinfo(PnlNumToEdit).iPanelType = 50
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_STDOPTRELASSOC
                     pnlinfo(PnlNumToEdit).iBtnTemplate = 0
                     pnlinfo(PnlNumToEdit).iBtnCount = 0
                     pnlinfo(PnlNumToEdit).bAutoTake = False
                     pnlinfo(PnlNumToEdit).bXpointGainReset = False
-                    pnlinfo(PnlNumToEdit).iDisplaySignalPresent = 0
+                    pnlinfo(PnlNumToEdit).iDisplaySignalPresent = gcPANEL_SIGNALPRESENT_NO
                     pnlinfo(PnlNumToEdit).bPresetExchange = False
                     pnlinfo(PnlNumToEdit).bAllowSumming = False
                     pnlinfo(PnlNumToEdit).bDisplayGainFader = False
                     pnlinfo(PnlNumToEdit).bDisplayButtonSymbols = False
                     pnlinfo(PnlNumToEdit).bDisplayOptRelTest = chkboxEnableOptoRelayTestBtns.Checked
                 Case Else
-                    pnlinfo(PnlNumToEdit).iPanelType = 0
+                    pnlinfo(PnlNumToEdit).iPanelType = gcPNLTYPE_STDSOCALPHASEL
                     pnlinfo(PnlNumToEdit).iBtnTemplate = 0
                     pnlinfo(PnlNumToEdit).iBtnCount = 0
                     pnlinfo(PnlNumToEdit).bAllowSumming = False
@@ -330,10 +329,10 @@ Partial Public Class Setup
                 ChangeThatRequireOptionReset = True
             ElseIf Not oldbDispBtnSymbols = pnlinfo(PnlNumToEdit).bDisplayButtonSymbols Then
                 ' A symbols or template change only refreshes buttons and does not rebuild panels.
-                Buttons_UpdateButtonTally(16383, 0, 16383)
+                Buttons_UpdateButtonTally(16383, gcTALLY_UPDATE_ALL, 16383)
             ElseIf Not oldiBtnTemplate = pnlinfo(PnlNumToEdit).iBtnTemplate Then
                 Buttons_UpdateButtonData(16383)
-                Buttons_UpdateButtonTally(16383, 0, 16383)
+                Buttons_UpdateButtonTally(16383, gcTALLY_UPDATE_ALL, 16383)
             End If
             If ChangeThatRequireOptionReset = True Then
                 Panels_RemoveAll()
@@ -341,21 +340,21 @@ Partial Public Class Setup
             End If
             ' These refreshes run on every edit save, whether or not the panels were rebuilt.
             Buttons_UpdateButtonData(16383)
-            Buttons_UpdateButtonTally(16383, 0, 16383)
+            Buttons_UpdateButtonTally(16383, gcTALLY_UPDATE_ALL, 16383)
             Panels_UpdateOptoAssoc(16383)
             ' Cleared before Panels_UpdateActiveChannel is called with 16383 in every channel
             ' argument.
             pnlinfo(PnlNumToEdit).iActiveChan = 16383
             Panels_UpdateActiveChannel(16383, 16383, 16383, 7)
-            Panels_UpdatePanelAlphas(10)
-            Panels_UpdatePanelAlphas(20)
-            Panels_UpdatePanelAlphas(30)
-            Panels_UpdatePanelAlphas(40)
+            Panels_UpdatePanelAlphas(gcALPHAS_INPT)
+            Panels_UpdatePanelAlphas(gcALPHAS_OUTPT)
+            Panels_UpdatePanelAlphas(gcALPHAS_OPTO)
+            Panels_UpdatePanelAlphas(gcALPHAS_RELAY)
             ' Uses the output just saved, which for types 1 and 5 is the value the panel already
             ' had.
             Panels_UpdateGainValue(pnlinfo(PnlNumToEdit).iOutpt)
             Panels_UpdateSignalPresentStatus(16383)
-            RecordSysLogItem("Setup_ExecSaveChanges", "Existing Panel had option changes saved", 0)
+            RecordSysLogItem("Setup_ExecSaveChanges", "Existing Panel had option changes saved", eLogMessageType.scINFO)
         Else
             ' Takes the index before iPanelIndex is incremented after Panels_CreatePanel.
             newpanel.iIndex = iPanelIndex
@@ -388,21 +387,21 @@ Partial Public Class Setup
             Next
             ' An index above 126 falls back to a minimum of 0, and a maximum of
             ' caMINMAXGAIN_XREF(0).
-            If cbMinGain.SelectedIndex <= 126 Then
+            If cbMinGain.SelectedIndex <= gcMINGAIN_INDEX Then
                 newpanel.iGainFaderMin = caMINMAXGAIN_XREF(cbMinGain.SelectedIndex)
             Else
-                newpanel.iGainFaderMin = 0
+                newpanel.iGainFaderMin = gcMINGAIN
             End If
-            If cbMaxGain.SelectedIndex <= 126 Then
+            If cbMaxGain.SelectedIndex <= gcMINGAIN_INDEX Then
                 newpanel.iGainFaderMax = caMINMAXGAIN_XREF(cbMaxGain.SelectedIndex)
             Else
-                newpanel.iGainFaderMax = caMINMAXGAIN_XREF(0)
+                newpanel.iGainFaderMax = caMINMAXGAIN_XREF(gcMAXGAIN_INDEX)
             End If
             ' Unlike the edit path, auto take and gain fader visibility are set per type here.
             ' Types 3 and 5 and unknown types save with no gain fader.
             Select Case cbPanelType.SelectedIndex
                 Case 0
-                    newpanel.iPanelType = 0
+                    newpanel.iPanelType = gcPNLTYPE_STDSOCALPHASEL
                     newpanel.bAutoTake = chkboxAutoTake.Checked
                     newpanel.bAllowSumming = False
                     newpanel.bDisplayGainFader = chkboxGainFaderVisible.Checked
@@ -424,14 +423,14 @@ Partial Public Class Setup
                         newpanel.iDevID = cbCtlDevID.SelectedIndex
                     End If
                 Case 1
-                    newpanel.iPanelType = 10
+                    newpanel.iPanelType = gcPNLTYPE_STDXYALPHASEL
                     newpanel.bAutoTake = False
                     newpanel.bAllowSumming = False
                     newpanel.bDisplayGainFader = chkboxGainFaderVisible.Checked
                     newpanel.bDisplayOptRelTest = False
                     newpanel.bDisplayButtonSymbols = False
                 Case 2
-                    newpanel.iPanelType = 100
+                    newpanel.iPanelType = gcPNLTYPE_STDBUTTON
                     newpanel.iBtnTemplate = cbBtnTemplate.SelectedIndex
                     newpanel.iBtnCount = cbBtnCount.SelectedIndex
                     newpanel.bAutoTake = chkboxAutoTake.Checked
@@ -455,7 +454,7 @@ Partial Public Class Setup
                         newpanel.iDevID = cbCtlDevID.SelectedIndex
                     End If
                 Case 4
-                    newpanel.iPanelType = 120
+                    newpanel.iPanelType = gcPNLTYPE_VERTBUTTON
                     newpanel.iBtnTemplate = cbBtnTemplate.SelectedIndex
                     newpanel.iBtnCount = cbBtnCount.SelectedIndex
                     newpanel.bAutoTake = chkboxAutoTake.Checked
@@ -479,7 +478,7 @@ Partial Public Class Setup
                         newpanel.iDevID = cbCtlDevID.SelectedIndex
                     End If
                 Case 3
-                    newpanel.iPanelType = 110
+                    newpanel.iPanelType = gcPNLTYPE_BUTTONONLY
                     newpanel.iBtnTemplate = cbBtnTemplate.SelectedIndex
                     newpanel.iBtnCount = cbBtnCount.SelectedIndex
                     newpanel.bAutoTake = False
@@ -503,18 +502,18 @@ Partial Public Class Setup
                         newpanel.iDevID = cbCtlDevID.SelectedIndex
                     End If
                 Case 5
-                    newpanel.iPanelType = 50
+                    newpanel.iPanelType = gcPNLTYPE_STDOPTRELASSOC
                     newpanel.bAutoTake = False
                     newpanel.bXpointGainReset = False
                     newpanel.bAllowSumming = False
                     newpanel.bDisplayGainFader = False
                     newpanel.bXpointGainReset = False
-                    newpanel.iDisplaySignalPresent = 0
+                    newpanel.iDisplaySignalPresent = gcPANEL_SIGNALPRESENT_NO
                     newpanel.bPresetExchange = False
                     newpanel.bDisplayButtonSymbols = False
                     newpanel.bDisplayOptRelTest = chkboxEnableOptoRelayTestBtns.Checked
                 Case Else
-                    newpanel.iPanelType = 0
+                    newpanel.iPanelType = gcPNLTYPE_STDSOCALPHASEL
                     newpanel.bAutoTake = chkboxAutoTake.Checked
                     newpanel.bAllowSumming = False
                     newpanel.bDisplayGainFader = False
@@ -542,12 +541,12 @@ Partial Public Class Setup
             iPanelIndex = iPanelIndex + 1
             Panels_SetInitialChans(newpanel.iIndex)
             Panels_UpdateOptoAssoc(16383)
-            pnlinfo(newpanel.iIndex).UpdateLabels(10)
-            pnlinfo(newpanel.iIndex).UpdateLabels(20)
-            pnlinfo(newpanel.iIndex).UpdateLabels(30)
-            pnlinfo(newpanel.iIndex).UpdateLabels(40)
+            pnlinfo(newpanel.iIndex).UpdateLabels(gcALPHAS_INPT)
+            pnlinfo(newpanel.iIndex).UpdateLabels(gcALPHAS_OUTPT)
+            pnlinfo(newpanel.iIndex).UpdateLabels(gcALPHAS_OPTO)
+            pnlinfo(newpanel.iIndex).UpdateLabels(gcALPHAS_RELAY)
             Buttons_UpdateButtonData(newpanel.iIndex)
-            Buttons_UpdateButtonTally(newpanel.iIndex, 0, 16383)
+            Buttons_UpdateButtonTally(newpanel.iIndex, gcTALLY_UPDATE_ALL, 16383)
             Panels_UpdateSignalPresentStatus(16383)
             ' Any control mode other than 1 or 2, including an unselected combo, is stored as 0
             ' and activates the output.
@@ -564,14 +563,14 @@ Partial Public Class Setup
             ' Rebuilt in pnlinfo order so that combo index and pnlinfo index stay equal, which the
             ' edit branch relies on.
             cbExistingPanels.Items.Clear()
-            msg = pnlinfo.Length
-            For panelloop = 0 To msg - 1
+            varPanelCount = pnlinfo.Length
+            For panelloop = 0 To varPanelCount - 1
                 cbExistingPanels.Items.Add(pnlinfo(panelloop).sPanelName)
             Next
             ' Leaves the last entry selected, so the next save with bCreatingNewPanel False edits
             ' that index.
-            cbExistingPanels.SelectedIndex = msg - 1
-            RecordSysLogItem("Setup_ExecSaveChanges", "New Panel was saved", 0)
+            cbExistingPanels.SelectedIndex = varPanelCount - 1
+            RecordSysLogItem("Setup_ExecSaveChanges", "New Panel was saved", eLogMessageType.scINFO)
         End If
         ' Reached only on success. Validation returns and HandleError leave the buttons and tab
         ' access as they were.
@@ -592,7 +591,7 @@ HandleError:
         If Err.Number = 0 Then Exit Sub
         ErrDescription = "Error # " & Str(Err.Number) & " was generated by " _
         & Err.Source & vbCrLf & Err.Description
-        RecordError("Setup_ExecSaveChanges", ErrDescription, 1)
+        RecordError("Setup_ExecSaveChanges", ErrDescription, scERROR)
 
     End Sub
 End Class
