@@ -32,22 +32,20 @@ Module FileIO
         Dim iUBound As Short
         Dim iLBound As Short
         Dim iXaxis, iYaxis, iXbound, iYbound As Short
-        Dim iLeft As Short
-        Dim iStartPos As Short
+        Dim iBusNumber As Short
+        Dim iBracketPos As Short
         Dim iPrevPanelCount As Short
         Dim iPanelNumber As Short
         Dim iFileNumber As Short
         Dim iActiveFlag As Short
         Dim bUpdateLastPanel As Boolean
         Dim pinfo As PanelCreateInfo
-        Dim msize As Point
-        Dim mloc As Point
 
         ' Reset so active panels get iIndex 0, 1, 2... in file order, whatever their Panel[n]
         ' number is.
         iPanelIndex = 0
         iPrevPanelCount = 0
-        iPanelNumber = &H3FFF
+        iPanelNumber = gcNOTDEFINED
         bUpdateLastPanel = False
 
         ' Sizes the bus array to 16 slots, 0 to 15, matching AssocBusOutpt_1 to AssocBusOutpt_16.
@@ -63,7 +61,7 @@ Module FileIO
         ' file. With no panels defined it holds 28 inactive default sections, and no panel gets
         ' created.
         If Not File.Exists(sysinfo.strPanelCfgFile) Then
-            RecordSysLogItem("FileIO_ReadPanelConfig", "No panel configuration found, new file created", 0)
+            RecordSysLogItem("FileIO_ReadPanelConfig", "No panel configuration found, new file created", eLogMessageType.scINFO)
             FileIO_WritePanelConfig()
         End If
 
@@ -84,7 +82,7 @@ Module FileIO
             ' before any panel is created and before the window is resized.
             If strParam = "File Type" Then
                 If strValue <> "Panel Config" Then
-                    RecordError("FileIO_ReadPanelConfig", "Unable To Read " & sysinfo.strPanelCfgFile & " File Not Of Proper Type", 1)
+                    RecordError("FileIO_ReadPanelConfig", "Unable To Read " & sysinfo.strPanelCfgFile & " File Not Of Proper Type", scERROR)
                     Exit Sub
                 End If
             End If
@@ -95,21 +93,21 @@ Module FileIO
                 If strParam = "" Then
                 Else
                     If strParam = "Width" Then
-                        iXbound = IIf(Val(strValue) < 450, 450, lValue)
+                        iXbound = IIf(Val(strValue) < gcMAINFORM_MINWIDTH, gcMAINFORM_MINWIDTH, lValue)
                     ElseIf strParam = "Height" Then
-                        iYbound = IIf(Val(strValue) < 250, 250, lValue)
+                        iYbound = IIf(Val(strValue) < gcMAINFORM_MINHEIGHT, gcMAINFORM_MINHEIGHT, lValue)
                     ElseIf strParam = "X" Then
-                        iXaxis = IIf(Val(strValue) < 10, 10, lValue)
+                        iXaxis = IIf(Val(strValue) < gcMAINFORM_MINLEFT, gcMAINFORM_MINLEFT, lValue)
                     ElseIf strParam = "Y" Then
-                        iYaxis = IIf(Val(strValue) < 10, 10, lValue)
+                        iYaxis = IIf(Val(strValue) < gcMAINFORM_MINTOP, gcMAINFORM_MINTOP, lValue)
                     End If
                 End If
             End If
             ' strSection keeps the last section name seen, so every entry line inside a Panel[n]
             ' section reaches this branch.
             If Mid(strSection, 1, 5) = "Panel" Then
-                iStartPos = InStr(strSection, "]")
-                iPanelNumber = Val(Mid(strSection, 7, iStartPos - 7))
+                iBracketPos = InStr(strSection, "]")
+                iPanelNumber = Val(Mid(strSection, 7, iBracketPos - 7))
                 ' A panel is created when the next section's Active entry arrives, because only
                 ' then have all fields of the previous section been read. iPanelIndex greater than
                 ' iPrevPanelCount means an active section was read since the last creation. This
@@ -118,8 +116,8 @@ Module FileIO
                     If iPanelIndex > iPrevPanelCount Then
                         ' PresetChan and ActiveChan are not stored in the file, so every created
                         ' panel starts with both at &H3FFF.
-                        pinfo.iPresetChan = &H3FFF
-                        pinfo.iActiveChan = &H3FFF
+                        pinfo.iPresetChan = gcNOTDEFINED
+                        pinfo.iActiveChan = gcNOTDEFINED
                         Panels_CreatePanel(pinfo)
                         iPrevPanelCount = iPanelIndex
                     End If
@@ -194,8 +192,8 @@ Module FileIO
                 ElseIf strParam = "PanelType" Then
                     pinfo.iPanelType = lValue
                 ElseIf Mid(strParam, 1, 13) = "AssocBusOutpt" Then
-                    iLeft = Val(Mid(strParam, 15, 2))
-                    pinfo.AssocBusOutpts(iLeft - 1) = lValue
+                    iBusNumber = Val(Mid(strParam, 15, 2))
+                    pinfo.AssocBusOutpts(iBusNumber - 1) = lValue
                 End If
             End If
         Next
@@ -204,17 +202,15 @@ Module FileIO
         ' created here. If the final section is inactive, the last active panel was already
         ' created at that section's Active line.
         If bUpdateLastPanel = True Then
-            pinfo.iPresetChan = &H3FFF
-            pinfo.iActiveChan = &H3FFF
+            pinfo.iPresetChan = gcNOTDEFINED
+            pinfo.iActiveChan = gcNOTDEFINED
             Panels_CreatePanel(pinfo)
         End If
 
         ' Width, height and position are only set when the Main Window entries are present, and
         ' the writer always emits all four.
-        msize = New Point(iXbound, iYbound)
-        frmMain.Size = msize
-        mloc = New Point(iXaxis, iYaxis)
-        frmMain.Location = mloc
+        frmMain.Size = New Point(iXbound, iYbound)
+        frmMain.Location = New Point(iXaxis, iYaxis)
         iDeviceIDTrackCount = GetDeviceIDTrackingList()
 
         Exit Sub
@@ -222,7 +218,7 @@ Module FileIO
 FileIO_ReadPanelConfig_Err:
         If Err.Number <> 0 Then
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("FileIO_ReadPanelConfig", strMsgText, 1)
+            RecordError("FileIO_ReadPanelConfig", strMsgText, scERROR)
         End If
 
     End Sub
@@ -271,7 +267,7 @@ FileIO_ReadPanelConfig_Err:
             Else
                 If strParam = "File Type" Then
                     If strValue <> "Program Config" Then
-                        RecordError("FileIO_ReadProgConfig", "Unable To Read PrgConfig.xml File Not Of Proper Type", 1)
+                        RecordError("FileIO_ReadProgConfig", "Unable To Read PrgConfig.xml File Not Of Proper Type", scERROR)
                         Exit Sub
                     End If
                 ElseIf strParam = "StartUp RegCheck" Then
@@ -301,11 +297,11 @@ FileIO_ReadPanelConfig_Err:
                     ' and that includes empty or non-numeric text because Val returns 0 for it.
                     sysinfo.sServerAdr = IIf(strValue = "", "127.0.0.1", strValue)
                 ElseIf strParam = "Server Port" Then
-                    sysinfo.iServerPort = IIf(lValue = 0, 1250, lValue)
+                    sysinfo.iServerPort = IIf(lValue = 0, gcDEFAULT_IPPORT, lValue)
                 ElseIf strParam = "Backup Server IP" Then
                     sysinfo.sServerAdr_BK = IIf(strValue = "", "127.0.0.1", strValue)
                 ElseIf strParam = "Backup Server Port" Then
-                    sysinfo.iServerPort_BK = IIf(lValue = 0, 1250, lValue)
+                    sysinfo.iServerPort_BK = IIf(lValue = 0, gcDEFAULT_IPPORT, lValue)
                 ElseIf strParam = "PanelConfigFile" Then
                     ' The entry fills the path field, and the name is derived from it with
                     ' Util_ParseFilename. The writer stores strPanelCfgFile under this key.
@@ -321,7 +317,7 @@ FileIO_ReadProgConfig_Err:
 
         If Err.Number <> 0 Then
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("FileIO_ReadProgConfig", strMsgText, 1)
+            RecordError("FileIO_ReadProgConfig", strMsgText, scERROR)
         End If
     End Sub
 
@@ -338,14 +334,14 @@ FileIO_ReadProgConfig_Err:
         sysinfo.bStartupRegCheck = True
         sysinfo.bAllowManualBkServerSwap = False
         sysinfo.bAllowWorkbenchColorChange = False
-        sysinfo.iWorkbenchColor = -12156236
+        sysinfo.iWorkbenchColor = gcDEFAULTCOLOR_WORKBENCH
         sysinfo.sTitle = ""
         sysinfo.iLicenseKeyType = &H3FFF
         sysinfo.sServerAdr = "127.0.0.1"
-        sysinfo.iServerPort = 1250
+        sysinfo.iServerPort = gcDEFAULT_IPPORT
         ' Written empty. The next read turns an empty Backup Server IP into 127.0.0.1.
         sysinfo.sServerAdr_BK = ""
-        sysinfo.iServerPort_BK = 1250
+        sysinfo.iServerPort_BK = gcDEFAULT_IPPORT
         ' Only the path field is set here. FileIO_WriteProgConfig writes strPanelCfgFile, so if
         ' that is still empty the file gets an empty PanelConfigFile and the reader falls back to
         ' "MultiPanel.saspcx".
@@ -361,7 +357,7 @@ FileIO_CreateDfltProgConfig_Err:
         If Err.Number <> 0 Then
             Dim strMsgText As String
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("FileIO_CreateDfltProgConfig", strMsgText, 1)
+            RecordError("FileIO_CreateDfltProgConfig", strMsgText, scERROR)
         End If
 
     End Function
@@ -376,7 +372,7 @@ FileIO_CreateDfltProgConfig_Err:
 
         Dim i, m, iBndx, iSize, iFileNumber As Integer
         Dim x As Short
-        Dim strOutputStr, strMsgText, strPort As String
+        Dim strOutputStr, strMsgText, strSectionName As String
         Dim strParam(15) As String
 
         If sysinfo.strPanelCfgFile = "" Then
@@ -386,8 +382,8 @@ FileIO_CreateDfltProgConfig_Err:
         iSize = pnlinfo.Length
         ' At most 28 panels are saved, and entries beyond index 27 are not written.
         ' FileIO_DeletePanel rejects indexes from 28 up.
-        If iSize > 28 Then
-            iSize = 28
+        If iSize > gcMAXPANELS Then
+            iSize = gcMAXPANELS
         ElseIf iSize = 0 Then
         End If
 
@@ -411,19 +407,19 @@ FileIO_CreateDfltProgConfig_Err:
         ' These are the same minimums the reader applies, so a saved window is never smaller than
         ' 450 by 250 and never placed left of or above 10.
         strOutputStr = "    <entry name=""Width"">" & _
-                        IIf(frmMain.Size.Width < 450, 450, frmMain.Size.Width) & _
+                        IIf(frmMain.Size.Width < gcMAINFORM_MINWIDTH, gcMAINFORM_MINWIDTH, frmMain.Size.Width) & _
                         "</entry>"
         PrintLine(iFileNumber, strOutputStr)
         strOutputStr = "    <entry name=""Height"">" & _
-                       IIf(frmMain.Size.Height < 250, 250, frmMain.Size.Height) & _
+                       IIf(frmMain.Size.Height < gcMAINFORM_MINHEIGHT, gcMAINFORM_MINHEIGHT, frmMain.Size.Height) & _
                        "</entry>"
         PrintLine(iFileNumber, strOutputStr)
         strOutputStr = "    <entry name=""X"">" & _
-                        IIf(frmMain.Location.X < 10, 10, frmMain.Location.X) & _
+                        IIf(frmMain.Location.X < gcMAINFORM_MINLEFT, gcMAINFORM_MINLEFT, frmMain.Location.X) & _
                         "</entry>"
         PrintLine(iFileNumber, strOutputStr)
         strOutputStr = "    <entry name=""Y"">" & _
-                        IIf(frmMain.Location.Y < 10, 10, frmMain.Location.Y) & _
+                        IIf(frmMain.Location.Y < gcMAINFORM_MINTOP, gcMAINFORM_MINTOP, frmMain.Location.Y) & _
                         "</entry>"
         PrintLine(iFileNumber, strOutputStr)
         strOutputStr = "  </section>"
@@ -433,8 +429,8 @@ FileIO_CreateDfltProgConfig_Err:
         For m = 0 To iSize - 1
             ' Section names must keep the form "Panel[n]", because the reader matches on the first
             ' five characters, "Panel".
-            strPort = "Panel[" & m & "]"
-            strOutputStr = "  <section name=""" & strPort & """>"
+            strSectionName = "Panel[" & m & "]"
+            strOutputStr = "  <section name=""" & strSectionName & """>"
             PrintLine(iFileNumber, strOutputStr)
             strOutputStr = "    <entry name=""Label"">" & pnlinfo(m).sPanelName & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
@@ -508,26 +504,26 @@ FileIO_CreateDfltProgConfig_Err:
 
         ' Write default values for any undefined panels
         For m = iSize To 27
-            strPort = "Panel[" & m & "]"
-            strOutputStr = "  <section name=""" & strPort & """>"
+            strSectionName = "Panel[" & m & "]"
+            strOutputStr = "  <section name=""" & strSectionName & """>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""Label"">" & strPort & "</entry>"
+            strOutputStr = "    <entry name=""Label"">" & strSectionName & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
             strOutputStr = "    <entry name=""Active"">" & 0 & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""PanelType"">" & &H3FFF & "</entry>"
+            strOutputStr = "    <entry name=""PanelType"">" & gcNOTDEFINED & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""UserGroup"">" & &H3FFF & "</entry>"
+            strOutputStr = "    <entry name=""UserGroup"">" & gcNOTDEFINED & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""BtnTemplate"">" & &H3FFF & "</entry>"
+            strOutputStr = "    <entry name=""BtnTemplate"">" & gcNOTDEFINED & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
             strOutputStr = "    <entry name=""UserBtnCount"">" & 8 & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""Input"">" & &H3FFF & "</entry>"
+            strOutputStr = "    <entry name=""Input"">" & gcNOTDEFINED & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""Output"">" & &H3FFF & "</entry>"
+            strOutputStr = "    <entry name=""Output"">" & gcNOTDEFINED & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""DeviceID"">" & &H3FFF & "</entry>"
+            strOutputStr = "    <entry name=""DeviceID"">" & gcNOTDEFINED & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
             strOutputStr = "    <entry name=""ControlMode"">" & 0 & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
@@ -553,13 +549,13 @@ FileIO_CreateDfltProgConfig_Err:
             PrintLine(iFileNumber, strOutputStr)
             strOutputStr = "    <entry name=""DisplayButtonSymbols"">" & False & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""DisplaySignalPresent"">" & 0 & "</entry>"
+            strOutputStr = "    <entry name=""DisplaySignalPresent"">" & gcPANEL_SIGNALPRESENT_NO & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
             strOutputStr = "    <entry name=""TrackFader"">" & False & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""FaderGainMin"">" & 0 & "</entry>"
+            strOutputStr = "    <entry name=""FaderGainMin"">" & gcMINGAIN & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
-            strOutputStr = "    <entry name=""FaderGainMax"">" & 1264 & "</entry>"
+            strOutputStr = "    <entry name=""FaderGainMax"">" & gcMAXGAIN & "</entry>"
             PrintLine(iFileNumber, strOutputStr)
             ' Default positions step by panel index, so Panel[5] sits at X 250, Y 500.
             strOutputStr = "    <entry name=""X"">" & m * 50 & "</entry>"
@@ -568,9 +564,9 @@ FileIO_CreateDfltProgConfig_Err:
             PrintLine(iFileNumber, strOutputStr)
             For iBndx = 0 To 15
                 strParam(iBndx) = "AssocBusOutpt_" & iBndx + 1
-                ' 16383 equals &H3FFF, the value FileIO_DeletePanel stores in each AssocBusOutpts
+                ' gcNOTDEFINED is the value FileIO_DeletePanel stores in each AssocBusOutpts
                 ' slot.
-                strOutputStr = "    <entry name=""" & strParam(iBndx) & """>" & 16383 & "</entry>"
+                strOutputStr = "    <entry name=""" & strParam(iBndx) & """>" & gcNOTDEFINED & "</entry>"
                 PrintLine(iFileNumber, strOutputStr)
             Next iBndx
 
@@ -588,7 +584,7 @@ FileIO_CreateDfltProgConfig_Err:
 FileIO_WritePanelConfig_Err:
         If Err.Number <> 0 Then
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("FileIO_WritePanelConfig", strMsgText, 1)
+            RecordError("FileIO_WritePanelConfig", strMsgText, scERROR)
         End If
         ' Closed here too, so an error while writing does not leave the file open.
         FileClose(iFileNumber)
@@ -684,7 +680,7 @@ FileIO_WriteProgConfig_Err:
 
         If Err.Number <> 0 Then
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("FileIO_WriteProgConfig", strMsgText, 1)
+            RecordError("FileIO_WriteProgConfig", strMsgText, scERROR)
         End If
         ' Closed here too, so an error while writing does not leave the file open.
         FileClose(iFileNumber)
@@ -700,7 +696,7 @@ FileIO_WriteProgConfig_Err:
 
         On Error GoTo FileIO_DeletePanel_Err
 
-        Dim strPort As String
+        Dim strName As String
         Dim iBndx As Short
 
         If sysinfo.strPanelCfgFile = "" Then
@@ -709,28 +705,28 @@ FileIO_WriteProgConfig_Err:
 
         ' Only indexes 0 to 27 exist in the file. A negative index passes this check, fails on the
         ' pnlinfo access below and lands in the handler.
-        If iPanelIndex >= 28 Then
-            RecordError("FileIO_DeletePanel", "Unable To Delete Panel - Invalid Panel Number(" & iPanelIndex & ") Specified", 1)
+        If iPanelIndex >= gcMAXPANELS Then
+            RecordError("FileIO_DeletePanel", "Unable To Delete Panel - Invalid Panel Number(" & iPanelIndex & ") Specified", scERROR)
             Exit Function
         End If
 
         ' The file must already exist, since this method only rewrites it.
         If Not File.Exists(sysinfo.strPanelCfgFile) Then
-            RecordError("FileIO_DeletePanel", "Unable To Delete Panel - '" & sysinfo.strPanelCfgFile & "' File Not Found", 1)
+            RecordError("FileIO_DeletePanel", "Unable To Delete Panel - '" & sysinfo.strPanelCfgFile & "' File Not Found", scERROR)
             Exit Function
         End If
 
-        strPort = "Panel[" & iPanelIndex & "]"
+        strName = "Panel[" & iPanelIndex & "]"
         ' This is the same label the writer gives undefined sections.
-        pnlinfo(iPanelIndex).sPanelName = strPort
+        pnlinfo(iPanelIndex).sPanelName = strName
         pnlinfo(iPanelIndex).bPanelActive = 0
-        pnlinfo(iPanelIndex).iUserGroup = &H3FFF
-        pnlinfo(iPanelIndex).iPanelType = &H3FFF
-        pnlinfo(iPanelIndex).iBtnTemplate = &H3FFF
+        pnlinfo(iPanelIndex).iUserGroup = gcNOTDEFINED
+        pnlinfo(iPanelIndex).iPanelType = gcNOTDEFINED
+        pnlinfo(iPanelIndex).iBtnTemplate = gcNOTDEFINED
         pnlinfo(iPanelIndex).iBtnCount = 8
-        pnlinfo(iPanelIndex).iInpt = &H3FFF
-        pnlinfo(iPanelIndex).iOutpt = &H3FFF
-        pnlinfo(iPanelIndex).iDevID = &H3FFF
+        pnlinfo(iPanelIndex).iInpt = gcNOTDEFINED
+        pnlinfo(iPanelIndex).iOutpt = gcNOTDEFINED
+        pnlinfo(iPanelIndex).iDevID = gcNOTDEFINED
         pnlinfo(iPanelIndex).iControlMode = 0
         pnlinfo(iPanelIndex).bAutoTake = False
         pnlinfo(iPanelIndex).bPresetExchange = False
@@ -745,15 +741,15 @@ FileIO_WriteProgConfig_Err:
         pnlinfo(iPanelIndex).bDisplayGainFader = False
         pnlinfo(iPanelIndex).bDisplayOptRelTest = False
         pnlinfo(iPanelIndex).bDisplayButtonSymbols = False
-        pnlinfo(iPanelIndex).iGainFaderMin = 0
-        pnlinfo(iPanelIndex).iGainFaderMax = 1264
+        pnlinfo(iPanelIndex).iGainFaderMin = gcMINGAIN
+        pnlinfo(iPanelIndex).iGainFaderMax = gcMAXGAIN
         ' Matches the writer's default position for this index.
         pnlinfo(iPanelIndex).iLocX = iPanelIndex * 50
         pnlinfo(iPanelIndex).iLocY = iPanelIndex * 100
         ' Reset the associated bus params to their defaults
         For iBndx = 0 To 15
-            strPort = "AssocBusOutpt_" & iBndx + 1
-            pnlinfo(iPanelIndex).AssocBusOutpts(iBndx) = &H3FFF
+            strName = "AssocBusOutpt_" & iBndx + 1
+            pnlinfo(iPanelIndex).AssocBusOutpts(iBndx) = gcNOTDEFINED
         Next iBndx
 
         FileIO_WritePanelConfig()
@@ -765,7 +761,7 @@ FileIO_DeletePanel_Err:
         If Err.Number <> 0 Then
             Dim strMsgText As String
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("FileIO_DeletePanel", strMsgText, 1)
+            RecordError("FileIO_DeletePanel", strMsgText, scERROR)
         End If
 
     End Function
@@ -811,7 +807,7 @@ FileIO_DeletePanel_Err:
         End If
 
         ' We want to append our output string to the errorlog.txt file
-        Dim sr As StreamWriter = File.AppendText(strLogFilePathName)
+        Dim swLog As StreamWriter = File.AppendText(strLogFilePathName)
             'Write to the file
             Dim strFunct As String = sFunct & "()    "
             ' Pads "name()    " to 30 characters to line up with the header columns. Longer names
@@ -822,9 +818,9 @@ FileIO_DeletePanel_Err:
             ' The timestamp is 22 characters, the width of the first dashed column, followed by
             ' the same four spaces as the header. The "/" in the format is the culture's date
             ' separator.
-            sr.WriteLine(String.Format("{0:MM/dd/yyyy hh:mm:ss tt}", System.DateTime.Now) & "    " & strFunct & sErrString)
+            swLog.WriteLine(String.Format("{0:MM/dd/yyyy hh:mm:ss tt}", System.DateTime.Now) & "    " & strFunct & sErrString)
             'Close the file
-            sr.Close()
+            swLog.Close()
 
         ' Does the file exist?
         If File.Exists(strLogFilePathName) Then
@@ -892,16 +888,16 @@ RecordError_Err:
         End If
 
         ' We want to append our output string to the activitylog.txt file
-        Dim sr As StreamWriter = File.AppendText(strLogFilePathName)
+        Dim swLog As StreamWriter = File.AppendText(strLogFilePathName)
             'Write to the file
             Dim strFunct As String = sFunct & "()    "
             ' Pads to 34 characters to match this log's wider header column.
             If strFunct.Length() < 34 Then
                 strFunct = strFunct.PadRight(34)
             End If
-            sr.WriteLine(String.Format("{0:MM/dd/yyyy hh:mm:ss tt}", System.DateTime.Now) & "    " & strFunct & sItemString)
+            swLog.WriteLine(String.Format("{0:MM/dd/yyyy hh:mm:ss tt}", System.DateTime.Now) & "    " & strFunct & sItemString)
             'Close the file
-            sr.Close()
+            swLog.Close()
 
         ' Does the file exist?
         If File.Exists(strLogFilePathName) Then
@@ -923,7 +919,7 @@ RecordSysLogItem_Err:
         If Err.Number <> 0 Then
             Dim strMsgText As String
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("RecordSysLogItem", strMsgText, 1)
+            RecordError("RecordSysLogItem", strMsgText, scERROR)
         End If
 
     End Sub
@@ -977,7 +973,7 @@ GetParamValuePair_Err:
         If Err.Number <> 0 Then
             Dim strMsgText As String
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("GetParamValuePair", strMsgText, 1)
+            RecordError("GetParamValuePair", strMsgText, scERROR)
         End If
 
     End Sub
@@ -1019,7 +1015,7 @@ GetParamValuePair_Err:
 GetFileType_Err:
         If Err.Number <> 0 Then
             strMsgText = "Error # " & Str(Err.Number) & " was generated by " & Err.Source & vbCrLf & Err.Description
-            RecordError("GetFileType", strMsgText, 1)
+            RecordError("GetFileType", strMsgText, scERROR)
         End If
 
     End Function

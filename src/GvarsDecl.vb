@@ -141,7 +141,7 @@ Public Structure PanelCreateInfo
    ' Information on the GainFader & Other Adjustment Ranges for the Current Panel...
    '
    Dim iGainFaderMax As Integer      ' Holds the gain fader maximum (should not be < 1200)
-   Dim iGainFaderMin As Integer      ' Holds the gain fader minimum (should not be >= iFaderMaxGain)
+   Dim iGainFaderMin As Integer      ' Holds the gain fader minimum (should not be >= iGainFaderMax)
    '
    ' Prior location of properties box, soft Key masters & overall panel...
    '
